@@ -15,10 +15,25 @@ def route(*paths):
     return deco
 
 
+# The programs send the PC's MAC address as the indexes of its characters in this key, with fillers from
+# "VOMIN" between them (GetMac4000); every call encodes it anew, so the server identifies a PC by the decoded MAC.
+MAC_KEY = ("MIIBIjANBgkqhkiG9w0BAQEFAAOCAQ8AMIIBCgKCAQEAxj2FRPDglsBqqwJ+y/s13f+V5axqXuB6q2n1sEdYVOMMEKAYVfMYYWWPZ7VdCEuN"
+           "rUYCJPihF65QdtxKqexRtPIp+GXMQBG/diSWUsBW4yDuVT1uv5w1t67LIFe+jFKBngpwsvr9QEl44SNyQfZ6+z8BcowOk/J7k1dofh3jhN8Z"
+           "9DlFXclJdjqkyJzMPUKy+uoMbZFVLvOmluUyhOHO1ijUIbPyXbefBPLK7uqBh7IcYGtK8PY9rG2Jy+BGHxSoidmVv+I9gqCTBcFsvLoxSso6"
+           "0DK2Is8l52U6RtwUW7KoiBA4mIV+4Q89vS3LDwSijiCzxjgYXJXhGKe9NRYjoQIDAQAB")
+
+
+def mac_of(code):
+    chars = [MAC_KEY[int(n)] for n in code.split("-") if n.isdigit() and int(n) < len(MAC_KEY)]
+    return "".join(c for c in chars if c not in "VOMIN") or code
+
+
 class Request:
     def __init__(self, method, host, path, query, form, body, headers):
         self.method, self.host, self.path, self.query = method, host, path, query
         self.form, self.body, self.headers = form, body, headers
+        if "mac_address" in form:
+            form["mac_address"] = mac_of(form["mac_address"])
 
 
 def hdr(text):

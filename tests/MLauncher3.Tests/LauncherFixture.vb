@@ -1,0 +1,86 @@
+' The launcher as the program runs it: frmMLauncher on its own UI thread (Application.Run), started from
+' the install folder (PCOTT_INSTALL_DIR, which holds chromedriver.exe) against the stand-in server that
+' scripts/test.sh starts, for a room that the fixture registers first (motel 1001, room 301).
+' Tests call the form's members on its UI thread with Run, and answer its modal dialogs with Answering.
+Public Class LauncherFixture
+    Implements IDisposable
+
+    Public Form As frmMLauncher
+    Private ReadOnly ui As Thread
+    Public ReadOnly Profile As String = Path.Combine(Path.GetTempPath(), "ml-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Environment.SetEnvironmentVariable("USERPROFILE", Profile)
+        Directory.CreateDirectory(Path.Combine(Profile, "AppData", "Local", "Pellatra", "Pcott"))
+        Environment.CurrentDirectory = Environment.GetEnvironmentVariable("PCOTT_INSTALL_DIR")
+        ReadConfirmStatus()
+        MotelRegister("1001", "301", "1234")
+        OttRegister("1001", "301")
+        Dim shown As New ManualResetEvent(False)
+        ui = New Thread(Sub()
+                            Form = New frmMLauncher()
+                            AddHandler Form.Shown, Sub() shown.Set()
+                            Application.Run(Form)
+                        End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Assert.True(shown.WaitOne(180000), "the launcher did not start")
+    End Sub
+
+    ' Runs f on the launcher's UI thread.
+    Public Function Run(Of T)(f As Func(Of T)) As T
+        Return CType(Form.Invoke(f), T)
+    End Function
+    Public Sub Run(f As Action)
+        Form.Invoke(f)
+    End Sub
+
+    ' Calls the form's member name (private ones too) on its UI thread.
+    Public Function CallMember(name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = GetType(frmMLauncher).GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Return Run(Function() m.Invoke(Form, args))
+    End Function
+
+    ' Runs f on the UI thread while every modal dialog that opens is answered: a password dialog gets
+    ' typed, then OK; a message box is closed. Returns what the dialogs showed (caption and text).
+    Public Function Answering(typed As String, f As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Run(Sub()
+                Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
+                AddHandler t.Tick, Sub()
+                                       For Each dlg As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                           If Not dlg.Modal Then Continue For
+                                           Dim msg = dlg.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                           seen.Add(dlg.Text & ": " & If(msg Is Nothing, "", msg.GetValue(dlg)))
+                                           Dim box = dlg.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                           If box IsNot Nothing And typed IsNot Nothing Then
+                                               box.Text = typed
+                                               dlg.AcceptButton.PerformClick()
+                                           Else
+                                               dlg.Close()
+                                           End If
+                                       Next
+                                   End Sub
+                t.Start()
+                Try
+                    f()
+                Finally
+                    t.Stop()
+                End Try
+            End Sub)
+        Return seen
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Form.Invoke(Sub() Form.Close())
+        Catch ex As Exception
+        End Try
+        ui.Join(60000)
+    End Sub
+End Class
+
+<CollectionDefinition("launcher")>
+Public Class LauncherCollection
+    Implements ICollectionFixture(Of LauncherFixture)
+End Class

@@ -1,0 +1,22 @@
+' M1: the launcher starts through its own Form2_Load: configuration read, laid out from it, docked, ready.
+<Collection("launcher")>
+Public Class StartTests
+    Private ReadOnly launcher As LauncherFixture
+
+    Public Sub New(launcher As LauncherFixture)
+        Me.launcher = launcher
+    End Sub
+
+    <Fact>
+    Public Sub StartsDockedWithTheRoomsServices()
+        Dim f = launcher.Form
+        Assert.True(bReadyGetCommand)
+        Assert.Equal("행복모텔", launcher.Run(Function() f.lblMotel_Name.Text))
+        Assert.Equal("Netflix", launcher.Run(Function() f.Button2.Tag))
+        Assert.Equal("넷플릭스", launcher.Run(Function() f.Button2.Text))
+        Dim area = Screen.PrimaryScreen.WorkingArea
+        Assert.Equal(area.Width, launcher.Run(Function() f.Left + f.Width))
+        Assert.True(launcher.Run(Function() f.Top = 0 Or f.Top + f.Height = area.Height))
+        Assert.NotEqual("", ChromiumVersion)
+    End Sub
+End Class
