@@ -6,7 +6,7 @@ PCOTT_ROOT=${PCOTT_ROOT:-$HOME/pcott}
 PF86="$PCOTT_ROOT/Program Files (x86)"
 INSTALL="$PF86/Pellatra_ott"
 PROFILE="$PCOTT_ROOT/Users/motel"
-CA="$PCOTT_ROOT/ca"
+CA=${PCOTT_CA:-$PCOTT_ROOT/ca}
 export MONO_IOMAP=all PCOTT_INSTALL_DIR="$INSTALL" LD_LIBRARY_PATH="$INSTALL"
 
 build() {
@@ -46,11 +46,11 @@ setup_machine() {  # /etc/hosts, a local CA trusted by Mono, the server certific
 
 start_server() {  # (re)starts the stand-in vendor server in the background on 80/443 with $VENDOR_STATE_DIR
   export VENDOR_STATE_DIR=${VENDOR_STATE_DIR:-$PCOTT_ROOT/vendor-state} VENDOR_CERT="$CA/server.crt" VENDOR_KEY="$CA/server.key"
-  pidf=/tmp/pcott-vendor-server.pid
-  [ -f $pidf ] && kill "$(cat $pidf)" 2>/dev/null && sleep 0.5
+  pidf="$PCOTT_ROOT/vendor-server.pid"; mkdir -p "$PCOTT_ROOT"
+  [ -f "$pidf" ] && kill "$(cat "$pidf")" 2>/dev/null && sleep 0.5
   mkdir -p "$VENDOR_STATE_DIR"
   python3 "$REPO/stubs/server/server.py" >> "$VENDOR_STATE_DIR/server.log" 2>&1 &
-  echo $! > $pidf
+  echo $! > "$pidf"
   for _ in $(seq 50); do curl -sk -o /dev/null https://127.0.0.1/ && return 0; sleep 0.2; done
   echo "stand-in server did not start: see $VENDOR_STATE_DIR/server.log" >&2; return 1
 }
