@@ -1,13 +1,13 @@
 ''' <summary>
 ''' The notice that the launcher is closing, shown by FormClosing while FormClosed cleans up
-''' (browser windows, slots, driver, threads); it goes away with the application. The cleanup
-''' blocks the UI thread, so Show paints the window at once.
+''' (browser windows, slots, driver, threads); it goes away with the application. It is the wait
+''' window with its own text.
 ''' </summary>
 Public Class frmClose
+    Inherits frmMessage
 
-    Public Overloads Sub Show()
-        MyBase.Show()
-        Refresh()
+    Public Sub New()
+        lblMessage.Text = "OTT 런처를 종료하고 있습니다..."
     End Sub
 
 End Class
