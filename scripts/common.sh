@@ -31,6 +31,8 @@ setup_machine() {  # /etc/hosts, a local CA trusted by Mono, the server certific
     cp "$CA/ca.crt" /usr/local/share/ca-certificates/pcott-stand-in-ca.crt
     update-ca-certificates >/dev/null 2>&1 && cert-sync --quiet /etc/ssl/certs/ca-certificates.crt
   fi
+  mkdir -p /etc/chromium/policies/managed  # chromium does not read the system's list: it takes the CA by machine policy
+  printf '{"CACertificates": ["%s"]}\n' "$(openssl x509 -in "$CA/ca.crt" -outform DER | base64 -w0)" > /etc/chromium/policies/managed/pcott-ca.json
   san=$(hosts | sed 's/^/DNS:/' | paste -sd,)
   openssl req -newkey rsa:2048 -nodes -subj "/CN=vendor stand-in" -keyout "$CA/server.key" -out "$CA/server.csr" 2>/dev/null
   openssl x509 -req -in "$CA/server.csr" -CA "$CA/ca.crt" -CAkey "$CA/ca.key" -CAcreateserial -days 825 \
@@ -41,7 +43,7 @@ setup_machine() {  # /etc/hosts, a local CA trusted by Mono, the server certific
   printf '<values>\n<value name="version"\ntype="string">%s</value>\n</values>\n' "$ver" > "$reg/values.xml"
   reg="$HOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/app paths/chrome.exe"
   mkdir -p "$reg"
-  printf '<values>\n<value name=""\ntype="string">%s</value>\n</values>\n' "$(command -v chromium)" > "$reg/values.xml"
+  printf '<values>\n<value name=""\ntype="string">%s</value>\n</values>\n' "$REPO/scripts/chromium" > "$reg/values.xml"
 }
 
 start_server() {  # (re)starts the stand-in vendor server in the background on 80/443 with $VENDOR_STATE_DIR
@@ -60,5 +62,9 @@ lay_out() {  # the install folder with the built programs, and the user's profil
   for d in 001_UpdateMlauncher 002_MLauncher3 003_UpdateCDriver; do
     [ -d "$REPO/$d/src/bin/Release" ] && cp -f "$REPO/$d/src/bin/Release/"*.{exe,dll,so} "$INSTALL/" 2>/dev/null || true
   done
+  # the browser extension stand-in, packed, where LaunchWebDriver looks for it (and in the install folder, for the tests)
+  ext=$(mktemp -d) && cp -r "$REPO/stubs/extension" "$ext/pcott30" && mkdir -p "$PROFILE/AppData/Local/Pellatra/Pcott"
+  "$REPO/scripts/chromium" --headless --user-data-dir="$ext/profile" --pack-extension="$ext/pcott30" >/dev/null 2>&1
+  cp -f "$ext/pcott30.crx" "$PROFILE/AppData/Local/Pellatra/Pcott/" && cp -f "$ext/pcott30.crx" "$INSTALL/" && rm -rf "$ext"
   [ -f "$INSTALL/chromedriver.exe" ] || mcs -nologo -out:"$INSTALL/chromedriver.exe" "$REPO/stubs/server/chromedriver.cs"
 }

@@ -199,7 +199,7 @@ Partial Public Class frmMLauncher
     Private Sub LaunchWebDriver(strPath As String, options As String, Optional wavveon As Boolean = False, Optional nfhelper As Boolean = False)
 
         Dim extpath As String
-        extpath = Environment.GetEnvironmentVariable("USERPROFILE") + "\AppData\Local\Pellatra\Pcott\pcott30.crx "
+        extpath = Environment.GetEnvironmentVariable("USERPROFILE") + "\AppData\Local\Pellatra\Pcott\pcott30.crx"
         Dim userdir As String
         Dim options1 As ChromeOptions = New ChromeOptions()
 
