@@ -33,6 +33,7 @@ Public Class frmPellaTra_Setup
             End If
 
             PellaTra_Library.OttRegister(txtMotel_Code.Text, txtRoom_Number.Text)
+            PellaTra_Library.bCloseandRestart = True
             Me.DialogResult = DialogResult.OK
             Me.Close()
         End If

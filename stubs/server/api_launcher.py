@@ -1,11 +1,13 @@
 """Stand-in for the vendor's launcher service used by MLauncher2 (002_MLauncher3): the room's configuration
 (API5002.php, as response headers), registration (API5003-5007), tickets (API6009), the state, lock and log
 calls (API6010-6013), the event coupons (API6020-6022), the news (API6030), the adult channel's API_1303.php,
-the runwc page, the pages the launcher's buttons open, and small generated PNG images.
+the runwc page, the pages the launcher's buttons open, small generated PNG images and the two remote support tools
+(/download/remote1.zip, remote2.zip: remotesupport.cs built into remoteN.exe and zipped on first request).
 What it keeps (state.json): motels (code -> name, key, passwords, coupon rules, services), rooms (MAC code ->
 motel code, room number, sound settings, services), accounts per service, tickets, coupons and the logs."""
-import json, secrets, struct, time, zlib, html, urllib.parse
-from routes import route, state, save, hdr
+import json, os, secrets, struct, subprocess, time, zlib, html, urllib.parse
+from routes import route, state, save, hdr, data_dir
+from api_update import HERE, make_zip, download
 
 BASE = "https://ott.example"
 API = BASE + "/API/php/"
@@ -176,6 +178,18 @@ def check_reset(req):
     changed = bool(room and room.pop("changed", False))
     save()
     return answer("Y" if changed else "N")
+
+
+@route("/download/remote1.zip", "/download/remote2.zip")
+def remote_tool(req):
+    """The remote support tools that the settings dialog downloads: remoteN.exe built from remotesupport.cs."""
+    name = req.path.rsplit("/", 1)[1][:-4]
+    if not os.path.exists(os.path.join(data_dir(), "download", name + ".zip")):
+        exe = os.path.join(data_dir(), name + ".exe")
+        subprocess.run(["mcs", "-nologo", "-r:System.Windows.Forms.dll", "-r:System.Drawing.dll", "-out:" + exe,
+                        os.path.join(HERE, "remotesupport.cs")], check=True)
+        make_zip(name + ".zip", {name + ".exe": exe})
+    return download(req)
 
 
 # ---------------- tickets, states, locks, logs ----------------
