@@ -253,6 +253,8 @@ Partial Public Class frmMLauncher
 
         mainprocess = Process.GetCurrentProcess
         mainprocess.EnableRaisingEvents = True
+        AddHandler SystemEvents.SessionEnded, AddressOf MySessionEndedEventHandler
+        AddHandler SystemEvents.DisplaySettingsChanged, AddressOf MyEventHandler1
 
         Try
             File.Delete("terminate.txt")

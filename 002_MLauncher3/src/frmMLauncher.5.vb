@@ -127,7 +127,7 @@ Partial Public Class frmMLauncher
     End Sub
 
     Private Sub pbNFHelper_Click(sender As Object, e As EventArgs) Handles pbNFHelper.Click
-        FrmNFhelper.Show()
+        FrmNFhelper.ShowDialog()
     End Sub
 
     ''' <summary>

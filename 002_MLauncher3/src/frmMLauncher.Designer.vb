@@ -38,7 +38,7 @@ Partial Class frmMLauncher
         Me.btnService1 = New System.Windows.Forms.Button()
         Me.btnService2 = New System.Windows.Forms.Button()
         Me.Messagehomebox = New System.Windows.Forms.PictureBox()
-        Me.WebBrowser1 = New System.Windows.Forms.WebBrowser()
+        Me.WebBrowser1 = New WebBrowser()
         Me.ToolTipforSpeaker = New System.Windows.Forms.ToolTip(Me.components)
         Me.NetflixTimer = New System.Windows.Forms.Timer(Me.components)
         Me.TvingTimer = New System.Windows.Forms.Timer(Me.components)

@@ -189,6 +189,9 @@ Partial Public Class frmMLauncher
         ' A success resets the failure count, so later failures start counting again from zero.
         webservicefailcount = 0
         WebServiceProcessId = WebDriverService.ProcessId
+        Dim driverProcess As Process = Process.GetProcessById(WebServiceProcessId)
+        driverProcess.EnableRaisingEvents = True
+        AddHandler driverProcess.Exited, AddressOf OnProcessExit
         Return WebServiceProcessId
     End Function
     ''' <summary>

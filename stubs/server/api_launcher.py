@@ -82,7 +82,7 @@ def config(req):
                   "motelmessagetitle": PAGES["motelmessagetitle"], "motelmessagetooltip": "모텔 안내 보기",
                   "wavveoncookie": "wo-app", "ottlableimage": "Y", "nfhelper": "Y",
                   **{k: "N" for k in ("mnrank", "wvrank", "nfrank", "tvrank", "dprank", "wcrank", "ogrank")}})
-    h.update({"config_pass": motel.get("config_pass", ""), "secureflag": "N", "prefixes": "http://127.0.0.1:8011/", "urlforapi": API, "lockfeature": "Y",
+    h.update({"config_pass": motel.get("config_pass", ""), "secureflag": "N", "prefixes": "http://localhost:8011/", "urlforapi": API, "lockfeature": "Y",
               "scrollnews": "Y", "taglog": "N"})
     for tag, (p, title) in SERVICES.items():
         h.update({p: yn(tag in on), p + "url": BASE + "/svc/" + p, p + "appid": p + "-app", p + "BtnEnabled": "Y",

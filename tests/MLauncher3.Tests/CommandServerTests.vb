@@ -1,0 +1,121 @@
+' M11, M14 to M18: the local command server, the free event, the news ticker, button pages, the code helper,
+' the motel label and closing, through frmMLauncher's own members and its server on http://localhost:8011/.
+<Collection("launcher")>
+Public Class CommandServerTests
+    Private ReadOnly launcher As LauncherFixture
+
+    Public Sub New(launcher As LauncherFixture)
+        Me.launcher = launcher
+    End Sub
+
+    Private Shared Function Ask(query As String) As String
+        Using c As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+            Return c.DownloadString("http://localhost:8011/?" & query)
+        End Using
+    End Function
+
+    ' M17: the extension's reports reach their members: a playing service starts its ping timer, a closed
+    ' window stops it; a ticket request answers the service's cookies.
+    <Fact>
+    Public Sub RequestsReachTheMembersThatTakeThem()
+        Dim f = launcher.Form
+        Assert.Equal("OK", Ask("cmd=playing&site=Netflix"))
+        Assert.True(launcher.Run(Function() f.NetflixTimer.Enabled))
+        Assert.Equal("OK", Ask("cmd=winclose&site=Netflix&elapsed=600"))
+        Assert.False(launcher.Run(Function() f.NetflixTimer.Enabled))
+        Assert.Contains("pcott_session", Ask("cmd=ticket&site=Netflix"))
+    End Sub
+
+    <Fact>
+    Public Sub UnknownRequestIsNotFound()
+        Dim ex = Assert.Throws(Of Net.WebException)(Sub() Ask("cmd=nothing"))
+        Assert.Equal(Net.HttpStatusCode.NotFound, CType(ex.Response, Net.HttpWebResponse).StatusCode)
+    End Sub
+
+    ' M14: the event page opens while the room has coupons; the page's call back (loosegame) records the play
+    ' and returns to the slider; the room must then wait, and once the month's coupons are won it is refused.
+    <Fact>
+    Public Sub FreeEventChecksTheRoomsCoupons()
+        Dim f = launcher.Form
+        Assert.True(launcher.Run(Function() f.DoPellatraFreeEvent()))
+        Assert.StartsWith(strEventHome, launcher.Run(Function() f.WebBrowser1.Url.ToString()))
+        Assert.True(launcher.Run(Function() f.EventTimer.Enabled))
+        Assert.Equal("OK", Ask("cmd=loosegame"))
+        Assert.StartsWith(strSliderHome, launcher.Run(Function() f.WebBrowser1.Url.ToString()))
+        Assert.False(launcher.Run(Function() f.EventTimer.Enabled))
+
+        Dim seen = launcher.Answering(Nothing, Sub() Assert.False(f.DoPellatraFreeEvent()))
+        Assert.Contains(seen, Function(s) s.Contains("이후에 참여하시기 바랍니다"))
+        For i = 1 To intCouponeLimit
+            Assert.Equal("OK", Ask("cmd=wingame&phone=Yes"))
+        Next
+        seen = launcher.Answering(Nothing, Sub() Assert.False(f.DoPellatraFreeEvent()))
+        Assert.Contains(seen, Function(s) s.Contains("이번달 쿠폰이 모두 소진되었습니다"))
+    End Sub
+
+    ' M16: the news ticker scrolls; the page picture turns the button page and back; the helper picture
+    ' opens the code dialog.
+    <Fact>
+    Public Sub NewsTickerScrolls()
+        Dim f = launcher.Form
+        Dim before = launcher.Run(Function() f.lblNews.Text)
+        Thread.Sleep(500)
+        Assert.NotEqual(before, launcher.Run(Function() f.lblNews.Text))
+    End Sub
+
+    <Fact>
+    Public Sub PagePictureTurnsTheButtonPage()
+        Dim f = launcher.Form
+        Assert.True(launcher.Run(Function() f.picPage.Visible))
+        launcher.CallMember("picPage_Click", f.picPage, EventArgs.Empty)
+        Assert.Equal("Websecret", launcher.Run(Function() f.Button2.Tag))
+        launcher.CallMember("picPage_Click", f.picPage, EventArgs.Empty)
+        Assert.Equal("Netflix", launcher.Run(Function() f.Button2.Tag))
+    End Sub
+
+    <Fact>
+    Public Sub HelperPictureOpensTheCodeDialog()
+        Dim f = launcher.Form
+        Dim seen = launcher.Answering(Nothing, Sub() launcher.CallMember("pbNFHelper_Click", f.pbNFHelper, EventArgs.Empty))
+        Assert.Contains(seen, Function(s) s.StartsWith("Form7"))
+    End Sub
+
+    ' M11: the OTT label hides the launcher and shows it again.
+    <Fact>
+    Public Sub OttLabelHidesAndShowsTheLauncher()
+        Dim f = launcher.Form
+        Dim hidden = bHideBottom
+        launcher.CallMember("lblOtt_Click", f.lblOtt, EventArgs.Empty)
+        Assert.Equal(Not hidden, bHideBottom)
+        launcher.CallMember("lblOtt_Click", f.lblOtt, EventArgs.Empty)
+        Assert.Equal(hidden, bHideBottom)
+    End Sub
+
+    ' M15: a right click on the motel name asks before closing; answering no leaves the launcher open.
+    <Fact>
+    Public Sub MotelNameRightClickAsksBeforeClosing()
+        Dim f = launcher.Form
+        If bHideBottom Then launcher.Run(Sub() f.doWindowcontrol(True))
+        Dim seen = launcher.Answering(Nothing, Sub() launcher.CallMember("lblMotel_Name_Click", f.lblMotel_Name, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
+        Assert.Contains(seen, Function(s) s.Contains("OTT 런처를 종료하시겠습니까?"))
+        Assert.True(launcher.Run(Function() f.Visible))
+    End Sub
+
+    ' M18: a second launcher, started and closed on its own UI thread, cleans up to "closed done!" and ends its
+    ' message loop. Its close stops the (shared) command server flag and resets the boot time, which are put back.
+    <Fact>
+    Public Sub ClosingCleansUpToClosedDone()
+        Dim booted = MainBootingTime
+        Dim ui As New Thread(Sub()
+                                 Dim second As New frmMLauncher()
+                                 AddHandler second.Shown, Sub() second.Close()
+                                 Application.Run(second)
+                             End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        Assert.True(ui.Join(180000), "the closing launcher did not end")
+        Assert.Equal("closed done!", File.ReadAllLines("terminate.txt").Last())
+        bHttpdRun = True
+        MainBootingTime = booted
+    End Sub
+End Class
