@@ -44,6 +44,9 @@ setup_machine() {  # /etc/hosts, a local CA trusted by Mono, the server certific
   reg="$HOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/app paths/chrome.exe"
   mkdir -p "$reg"
   printf '<values>\n<value name=""\ntype="string">%s</value>\n</values>\n' "$REPO/scripts/chromium" > "$reg/values.xml"
+  mkdir -p /windows/system32  # c:\windows\system32 under MONO_IOMAP=all: the sound panel and mixer the launcher starts
+  mcs -nologo -r:System.Windows.Forms.dll -out:/windows/system32/control.exe "$REPO/stubs/windows/soundpanel.cs"
+  cp -f /windows/system32/control.exe /windows/system32/sndvol.exe
 }
 
 start_server() {  # (re)starts the stand-in vendor server in the background on 80/443 with $VENDOR_STATE_DIR

@@ -189,9 +189,13 @@ Partial Public Class frmMLauncher
         ' A success resets the failure count, so later failures start counting again from zero.
         webservicefailcount = 0
         WebServiceProcessId = WebDriverService.ProcessId
-        Dim driverProcess As Process = Process.GetProcessById(WebServiceProcessId)
-        driverProcess.EnableRaisingEvents = True
-        AddHandler driverProcess.Exited, AddressOf OnProcessExit
+        Try
+            Dim driverProcess As Process = Process.GetProcessById(WebServiceProcessId)
+            driverProcess.EnableRaisingEvents = True
+            AddHandler driverProcess.Exited, AddressOf OnProcessExit
+        Catch ex As ArgumentException
+            ' The driver has already ended.
+        End Try
         Return WebServiceProcessId
     End Function
     ''' <summary>
