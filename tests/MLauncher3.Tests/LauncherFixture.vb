@@ -41,25 +41,31 @@ Public Class LauncherFixture
         Return Run(Function() m.Invoke(Form, args))
     End Function
 
-    ' Runs f on the UI thread while every modal dialog that opens is answered: a password dialog gets
-    ' typed, then OK; a message box is closed. Returns what the dialogs showed (caption and text).
-    Public Function Answering(typed As String, f As Action) As List(Of String)
+    ' Runs f on the UI thread while the topmost modal dialog is answered as a user would: a message box gets OK,
+    ' a password dialog gets typed, then OK; another dialog gets a click on the button that fill returns for it
+    ' (none: it is left alone), or is closed when there is no fill. Returns what the message boxes and the closed
+    ' dialogs showed (caption: text).
+    Public Function Answering(typed As String, f As Action, Optional fill As Func(Of Form, Button) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Run(Sub()
                 Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
                 AddHandler t.Tick, Sub()
-                                       For Each dlg As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                           If Not dlg.Modal Then Continue For
-                                           Dim msg = dlg.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                           seen.Add(dlg.Text & ": " & If(msg Is Nothing, "", msg.GetValue(dlg)))
-                                           Dim box = dlg.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                           If box IsNot Nothing And typed IsNot Nothing Then
-                                               box.Text = typed
-                                               dlg.AcceptButton.PerformClick()
-                                           Else
-                                               dlg.Close()
-                                           End If
-                                       Next
+                                       Dim dlg As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(d) d.Modal)
+                                       If dlg Is Nothing Then Return
+                                       Dim msg = dlg.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                       If msg IsNot Nothing Then
+                                           seen.Add(dlg.Text & ": " & msg.GetValue(dlg))
+                                           dlg.DialogResult = DialogResult.OK
+                                       ElseIf TypeOf dlg Is frmPassword Then
+                                           dlg.Controls.OfType(Of TextBox)().First().Text = typed
+                                           dlg.AcceptButton.PerformClick()
+                                       ElseIf fill IsNot Nothing Then
+                                           Dim b As Button = fill(dlg)
+                                           If b IsNot Nothing Then dlg.BeginInvoke(Sub() b.PerformClick())
+                                       Else
+                                           seen.Add(dlg.Text & ": ")
+                                           dlg.Close()
+                                       End If
                                    End Sub
                 t.Start()
                 Try

@@ -12,35 +12,10 @@ Public Class SetupTests
         f = launcher.Form
     End Sub
 
-    ' Runs act on the UI thread and answers the topmost modal dialog as a user would: the settings dialog
-    ' gets the next of fills, then a click on the button it returns; the code dialog gets typed, then OK;
-    ' a message box gets OK. Returns the message boxes' texts.
+    ' Runs act on the UI thread, answering its dialogs (LauncherFixture.Answering): the settings dialog gets
+    ' the next of fills, then a click on the button it returns; the code dialog gets typed.
     Private Function Answering(act As Action) As List(Of String)
-        Dim said As New List(Of String)
-        launcher.Run(Sub()
-                         Dim t As New System.Windows.Forms.Timer With {.Interval = 300}
-                         AddHandler t.Tick, Sub()
-                                                Dim dlg = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(d) d.Modal)
-                                                Dim msg = dlg?.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                                If msg IsNot Nothing Then
-                                                    said.Add(msg.GetValue(dlg))
-                                                    dlg.DialogResult = DialogResult.OK
-                                                ElseIf TypeOf dlg Is frmPassword Then
-                                                    dlg.Controls.OfType(Of TextBox)().First().Text = typed
-                                                    dlg.AcceptButton.PerformClick()
-                                                ElseIf TypeOf dlg Is frmPellaTra_Setup AndAlso fills.Count > 0 Then
-                                                    Dim b = fills.Dequeue()(dlg)
-                                                    dlg.BeginInvoke(Sub() b.PerformClick())
-                                                End If
-                                            End Sub
-                         t.Start()
-                         Try
-                             act()
-                         Finally
-                             t.Stop()
-                         End Try
-                     End Sub)
-        Return said
+        Return launcher.Answering(typed, act, Function(d) If(TypeOf d Is frmPellaTra_Setup AndAlso fills.Count > 0, fills.Dequeue()(d), Nothing))
     End Function
 
     Private Sub OpenSettings()
@@ -69,7 +44,7 @@ Public Class SetupTests
                           End Function)
         Next
         Dim said = Answering(AddressOf OpenSettings)
-        Assert.Equal({"모텔 인증키가 일치하지 않습니다.", "정상적으로 등록 되었습니다."}, said)
+        Assert.Equal({"PC OTT 설정: 모텔 인증키가 일치하지 않습니다.", "PC OTT 설정: 정상적으로 등록 되었습니다."}, said)
         Assert.True(bInstalled)
         Assert.Equal("행복모텔", launcher.Run(Function() f.lblMotel_Name.Text))
         Assert.Equal("301", launcher.Run(Function() f.Button12.Text))
@@ -84,7 +59,7 @@ Public Class SetupTests
             Assert.True(bInstalled)
             typed = strConfig_Pass
             Dim said = Answering(Sub() WithSetup(Sub(s) s.btnRemove.PerformClick()))
-            Assert.StartsWith("정상적으로 제거 되었습니다.", said.Last())
+            Assert.StartsWith("PC OTT 설정: 정상적으로 제거 되었습니다.", said.Last())
             Assert.True(bCloseApplication)
             ReadConfirmStatus()
             Assert.False(bInstalled)
