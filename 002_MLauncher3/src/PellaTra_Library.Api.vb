@@ -7,38 +7,33 @@ Imports Newtonsoft.Json
 Partial Public Module PellaTra_Library
 
     ''' <summary>
-    ''' Posts the form data to url the way logRentState does and returns the response; the caller
-    ''' reads and closes it. Network and HTTP errors are thrown to the caller.
+    ''' Posts the form data to url the way logRentState does and returns the response body (UTF-8)
+    ''' and, through result and headers, its "result" header and all its headers; any error gives an
+    ''' empty body and result, and no headers.
     ''' </summary>
-    Private Function postApi(url As String, data As String) As HttpWebResponse
-        Dim req As HttpWebRequest = WebRequest.Create(url)
-        req.Method = "POST"
-        Dim bytes As Byte() = Encoding.UTF8.GetBytes(data)
-        req.ContentType = "application/x-www-form-urlencoded"
-        req.ContentLength = bytes.Length
-        req.UserAgent = constUseragent
-        Dim reqstr As Stream = req.GetRequestStream()
-        reqstr.Write(bytes, 0, bytes.Length)
-        reqstr.Close()
-        Return req.GetResponse()
-    End Function
-
-    ''' <summary>
-    ''' Posts to script under strUrlforAPI and returns the response body (UTF-8) and, through
-    ''' result, its "result" header; any error gives an empty body and result.
-    ''' </summary>
-    Private Function callApi(script As String, data As String, Optional ByRef result As String = "") As String
+    Private Function callApi(url As String, data As String, Optional ByRef result As String = "", Optional ByRef headers As WebHeaderCollection = Nothing) As String
         Dim body As String = ""
         result = ""
+        headers = Nothing
         Try
-            Using rslt As HttpWebResponse = postApi(strUrlforAPI & script, data)
-                result = rslt.Headers("result") & ""
+            Dim req As HttpWebRequest = WebRequest.Create(url)
+            req.Method = "POST"
+            Dim bytes As Byte() = Encoding.UTF8.GetBytes(data)
+            req.ContentType = "application/x-www-form-urlencoded"
+            req.ContentLength = bytes.Length
+            req.UserAgent = constUseragent
+            Using reqstr As Stream = req.GetRequestStream()
+                reqstr.Write(bytes, 0, bytes.Length)
+            End Using
+            Using rslt As HttpWebResponse = req.GetResponse()
                 Using sr As New StreamReader(rslt.GetResponseStream(), Encoding.UTF8)
                     body = sr.ReadToEnd()
                 End Using
+                headers = rslt.Headers
+                result = headers("result") & ""
             End Using
         Catch ex As Exception
-            Console.WriteLine(script & " Exception")
+            Console.WriteLine(url & " Exception")
             Console.WriteLine(ex.Message)
         End Try
         Return body
@@ -55,21 +50,10 @@ Partial Public Module PellaTra_Library
         Dim data As String = "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&service=" & ottServices(index).tag &
             "&appid=" & HttpUtility.UrlEncode(ottServices(index).applicationid) & "&userid=" & HttpUtility.UrlEncode(userid) &
             "&logid=" & ottServices(index).seqid & "&ping=" & IIf(bPing, "Y", "N") & "&extra=" & HttpUtility.UrlEncode(extra)
-        Dim seqid As String = ""
-        Dim body As String = ""
-        Try
-            Using rslt As HttpWebResponse = postApi(strCookieFetchUrl, data)
-                seqid = rslt.Headers("seqid") & ""
-                ottServices(index).RepairMode = rslt.Headers("repair") = "Y"
-                Using sr As New StreamReader(rslt.GetResponseStream(), Encoding.UTF8)
-                    body = sr.ReadToEnd()
-                End Using
-            End Using
-        Catch ex As Exception
-            Console.WriteLine("getTicketandPing Exception")
-            Console.WriteLine(ex.Message)
-            Return False
-        End Try
+        Dim headers As WebHeaderCollection = Nothing
+        Dim body As String = callApi(strCookieFetchUrl, data, , headers)
+        If headers Is Nothing Then Return False
+        ottServices(index).RepairMode = headers("repair") = "Y"
         ' An empty answer is the server's refusal: no free account, or no ticket to ping.
         If body = "" Then Return False
         If bPing Then Return True
@@ -89,7 +73,7 @@ Partial Public Module PellaTra_Library
             .bAutoset = ticket.autoset = "Y"
             .bidnotify = ticket.idnotify = "Y"
             .EmergencyMode = ticket.emergency = "Y"
-            .seqid = seqid
+            .seqid = headers("seqid") & ""
             .bsessions = True
             .state = "Y"
             .launchtime = Now
@@ -102,7 +86,7 @@ Partial Public Module PellaTra_Library
     ''' again). The slot's own state is left to the caller.
     ''' </summary>
     Public Sub changeState(index As Integer, state As String)
-        callApi("API6011.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&service=" & ottServices(index).tag &
+        callApi(strUrlforAPI & "API6011.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&service=" & ottServices(index).tag &
                 "&logid=" & ottServices(index).seqid & "&state=" & state)
     End Sub
 
@@ -111,7 +95,7 @@ Partial Public Module PellaTra_Library
     ''' (password reset) or "F" (windows closed too quickly).
     ''' </summary>
     Public Sub lockUser(index As Integer, reason As String)
-        callApi("API6012.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&service=" & ottServices(index).tag &
+        callApi(strUrlforAPI & "API6012.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&service=" & ottServices(index).tag &
                 "&userid=" & HttpUtility.UrlEncode(ottServices(index).id) & "&logid=" & ottServices(index).seqid & "&reason=" & reason)
     End Sub
 
@@ -119,7 +103,7 @@ Partial Public Module PellaTra_Library
     ''' Sends one error line to the server's log.
     ''' </summary>
     Public Sub logOttMessage(errcode As Integer, title As String, message As String, tag As String)
-        callApi("API6013.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&errcode=" & errcode &
+        callApi(strUrlforAPI & "API6013.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&errcode=" & errcode &
                 "&title=" & HttpUtility.UrlEncode(title) & "&message=" & HttpUtility.UrlEncode(message) & "&tag=" & HttpUtility.UrlEncode(tag))
     End Sub
 
@@ -129,18 +113,14 @@ Partial Public Module PellaTra_Library
     ''' reached.
     ''' </summary>
     Public Function ReadCouphoneStatus() As Boolean
-        Try
-            Using rslt As HttpWebResponse = postApi(strUrlforAPI & "API6020.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code)
-                intUsedCoupone = Convert.ToInt32(rslt.Headers("usedcoupone"))
-                intCouponeLimit = Convert.ToInt32(rslt.Headers("couponelimit"))
-                intRemainTime = Convert.ToInt32(rslt.Headers("remaintime"))
-                Return rslt.Headers("result") = "Y"
-            End Using
-        Catch ex As Exception
-            Console.WriteLine("ReadCouphoneStatus Exception")
-            Console.WriteLine(ex.Message)
-            Return False
-        End Try
+        Dim result As String = ""
+        Dim headers As WebHeaderCollection = Nothing
+        callApi(strUrlforAPI & "API6020.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code, result, headers)
+        If headers Is Nothing Then Return False
+        intUsedCoupone = Convert.ToInt32(headers("usedcoupone"))
+        intCouponeLimit = Convert.ToInt32(headers("couponelimit"))
+        intRemainTime = Convert.ToInt32(headers("remaintime"))
+        Return result = "Y"
     End Function
 
     ''' <summary>
@@ -148,7 +128,7 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function WriteCouphoneInfo(phone As String) As Boolean
         Dim result As String = ""
-        callApi("API6021.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&phone=" & HttpUtility.UrlEncode(phone), result)
+        callApi(strUrlforAPI & "API6021.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code & "&phone=" & HttpUtility.UrlEncode(phone), result)
         Return result = "Y"
     End Function
 
@@ -156,14 +136,14 @@ Partial Public Module PellaTra_Library
     ''' Records a play, which starts the room's waiting time.
     ''' </summary>
     Public Sub SetCouphonePlayTime()
-        callApi("API6022.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code)
+        callApi(strUrlforAPI & "API6022.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code)
     End Sub
 
     ''' <summary>
     ''' The news JSON ({"record":[{"title":...}]}); empty when the server is not reached.
     ''' </summary>
     Public Function Getmovienews() As String
-        Return callApi("API6030.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code)
+        Return callApi(strUrlforAPI & "API6030.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code)
     End Function
 
     ''' <summary>
@@ -172,7 +152,7 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function MotelRegister(code As String, room As String, key As String) As Boolean
         Dim result As String = ""
-        Dim message As String = callApi("API5003.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) &
+        Dim message As String = callApi(strUrlforAPI & "API5003.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) &
                                         "&room=" & HttpUtility.UrlEncode(room) & "&key=" & HttpUtility.UrlEncode(key), result)
         If result <> "Y" Then MsgBox(message, MsgBoxStyle.Exclamation, "PC OTT 설정")
         Return result = "Y"
@@ -183,7 +163,7 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function MotelUnregister() As Boolean
         Dim result As String = ""
-        Dim message As String = callApi("API5004.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code, result)
+        Dim message As String = callApi(strUrlforAPI & "API5004.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code, result)
         If result <> "Y" Then MsgBox(message, MsgBoxStyle.Exclamation, "PC OTT 설정")
         Return result = "Y"
     End Function
@@ -192,7 +172,7 @@ Partial Public Module PellaTra_Library
     ''' Registers the room's use of the motel's OTT services.
     ''' </summary>
     Public Sub OttRegister(code As String, room As String)
-        callApi("API5005.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) & "&room=" & HttpUtility.UrlEncode(room))
+        callApi(strUrlforAPI & "API5005.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) & "&room=" & HttpUtility.UrlEncode(room))
     End Sub
 
     ''' <summary>
@@ -201,7 +181,7 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function SaveSound(bRemote As Boolean, code As String, room As String) As Boolean
         Dim result As String = ""
-        callApi("API5006.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) & "&room=" & HttpUtility.UrlEncode(room) &
+        callApi(strUrlforAPI & "API5006.php", "mac_address=" & strMac_address & "&code=" & HttpUtility.UrlEncode(code) & "&room=" & HttpUtility.UrlEncode(room) &
                 "&sound1=" & HttpUtility.UrlEncode(deviceForTV) & "&sound2=" & HttpUtility.UrlEncode(deviceForPC) &
                 "&tv_sound=" & HttpUtility.UrlEncode(strAutoSound) & "&remote=" & IIf(bRemote, "Y", "N"), result)
         Return result = "Y"
@@ -212,7 +192,7 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function checkreset() As Boolean
         Dim result As String = ""
-        callApi("API5007.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code, result)
+        callApi(strUrlforAPI & "API5007.php", "mac_address=" & strMac_address & "&code=" & strMotel_Code, result)
         Return result = "Y"
     End Function
 End Module
