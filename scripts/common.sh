@@ -37,13 +37,14 @@ setup_machine() {  # /etc/hosts, a local CA trusted by Mono, the server certific
   openssl req -newkey rsa:2048 -nodes -subj "/CN=vendor stand-in" -keyout "$CA/server.key" -out "$CA/server.csr" 2>/dev/null
   openssl x509 -req -in "$CA/server.csr" -CA "$CA/ca.crt" -CAkey "$CA/ca.key" -CAcreateserial -days 825 \
     -extfile <(echo "subjectAltName=$san") -out "$CA/server.crt" 2>/dev/null
+  ln -f /usr/lib/chromium/chromium /usr/lib/chromium/chrome  # scripts/chrome runs it: processes named chrome
   ver=$(chromium --version 2>/dev/null | awk '{print $2}')
   reg="$HOME/.mono/registry/CurrentUser/software/google/chrome/blbeacon"
   mkdir -p "$reg"
   printf '<values>\n<value name="version"\ntype="string">%s</value>\n</values>\n' "$ver" > "$reg/values.xml"
   reg="$HOME/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/app paths/chrome.exe"
   mkdir -p "$reg"
-  printf '<values>\n<value name=""\ntype="string">%s</value>\n</values>\n' "$REPO/scripts/chromium" > "$reg/values.xml"
+  printf '<values>\n<value name=""\ntype="string">%s</value>\n</values>\n' "$REPO/scripts/chrome" > "$reg/values.xml"
   mkdir -p /windows/system32  # c:\windows\system32 under MONO_IOMAP=all: the sound panel and mixer the launcher starts
   mcs -nologo -r:System.Windows.Forms.dll -out:/windows/system32/control.exe "$REPO/stubs/windows/soundpanel.cs"
   cp -f /windows/system32/control.exe /windows/system32/sndvol.exe
@@ -67,7 +68,7 @@ lay_out() {  # the install folder with the built programs, and the user's profil
   done
   # the browser extension stand-in, packed, where LaunchWebDriver looks for it (and in the install folder, for the tests)
   ext=$(mktemp -d) && cp -r "$REPO/stubs/extension" "$ext/pcott30" && mkdir -p "$PROFILE/AppData/Local/Pellatra/Pcott"
-  "$REPO/scripts/chromium" --headless --user-data-dir="$ext/profile" --pack-extension="$ext/pcott30" >/dev/null 2>&1
+  "$REPO/scripts/chrome" --headless --user-data-dir="$ext/profile" --pack-extension="$ext/pcott30" >/dev/null 2>&1
   cp -f "$ext/pcott30.crx" "$PROFILE/AppData/Local/Pellatra/Pcott/" && cp -f "$ext/pcott30.crx" "$INSTALL/" && rm -rf "$ext"
   [ -f "$INSTALL/chromedriver.exe" ] || mcs -nologo -out:"$INSTALL/chromedriver.exe" "$REPO/stubs/server/chromedriver.cs"
 }

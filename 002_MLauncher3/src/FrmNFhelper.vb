@@ -223,6 +223,26 @@ Public Class FrmNFhelper
 
     End Sub
 
+    ''' <summary>
+    ''' In the helper window that the launcher opened with the room's Netflix ticket, types PinValue into the TV
+    ''' sign-in page and sends it, then shows the page's answer (class "ok" when the TV is signed in) and closes
+    ''' the window.
+    ''' </summary>
+    Public Sub SignInTv(driver As IWebDriver)
+        Const title As String = "TV에서 넷플릭스 로그인"
+        Try
+            Dim wait As New WebDriverWait(driver, TimeSpan.FromSeconds(30))
+            wait.Until(ExpectedConditions.ElementIsVisible(By.Name("code"))).SendKeys(PinValue)
+            driver.FindElement(By.CssSelector("[type=submit]")).Click()
+            Dim result As IWebElement = wait.Until(ExpectedConditions.ElementIsVisible(By.Id("result")))
+            MsgBox(result.Text, IIf(result.GetAttribute("class") = "ok", MsgBoxStyle.Information, MsgBoxStyle.Exclamation), title)
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, title)
+        Finally
+            driver.Quit()
+        End Try
+    End Sub
+
     Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
         ' Asks for confirmation first; restart is called only when the user answers OK.
         Dim re1 = MsgBox("재 실행 하시겠습니까?", MsgBoxStyle.OkCancel, "무비넷 x eldelor")

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Text
 Imports Microsoft.Win32
 Imports Newtonsoft.Json.Linq
 
@@ -53,15 +54,15 @@ Partial Public Module PellaTra_Library
     End Function
 
     ''' <summary>
-    ''' Ends the process whose main window has exactly this caption.
+    ''' Ends the process that owns the top-level window with exactly this caption.
     ''' </summary>
     Public Sub KillProcessbyName(caption As String)
-        For Each p As Process In Process.GetProcesses()
-            Try
-                If p.MainWindowHandle <> IntPtr.Zero AndAlso p.MainWindowTitle = caption Then p.Kill()
-            Catch ex As Exception
-            End Try
-        Next
+        Dim pid As Integer
+        GetWindowThreadProcessId(FindWindowByCaption(IntPtr.Zero, caption), pid)
+        Try
+            If pid <> 0 Then Process.GetProcessById(pid).Kill()
+        Catch ex As Exception
+        End Try
     End Sub
 
     ''' <summary>
@@ -77,20 +78,19 @@ Partial Public Module PellaTra_Library
     End Sub
 
     ''' <summary>
-    ''' The handle of a main window whose caption contains title, brought to the front with bFront;
-    ''' IntPtr.Zero when there is none.
+    ''' The handle of a top-level window whose caption contains title, brought to the front with
+    ''' bFront; IntPtr.Zero when there is none.
     ''' </summary>
     Public Function findwindowontop(title As String, bFront As Boolean) As IntPtr
-        For Each p As Process In Process.GetProcesses()
-            Try
-                If p.MainWindowHandle <> IntPtr.Zero AndAlso p.MainWindowTitle.Contains(title) Then
-                    If bFront Then ShowWindow(p.MainWindowHandle, 9) : SetForegroundWindow(p.MainWindowHandle)
-                    Return p.MainWindowHandle
-                End If
-            Catch ex As Exception
-            End Try
-        Next
-        Return IntPtr.Zero
+        Dim found As IntPtr = IntPtr.Zero
+        EnumWindows(Function(hWnd, lParam)
+                        Dim caption As New StringBuilder(1024)
+                        GetWindowText(hWnd, caption, caption.Capacity)
+                        If caption.ToString().Contains(title) Then found = hWnd
+                        Return found = IntPtr.Zero
+                    End Function, IntPtr.Zero)
+        If found <> IntPtr.Zero And bFront Then ShowWindow(found, 9) : SetForegroundWindow(found)
+        Return found
     End Function
 
     ''' <summary>

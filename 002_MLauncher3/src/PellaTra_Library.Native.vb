@@ -11,6 +11,24 @@ Partial Public Module PellaTra_Library
     Public Function FindWindowByCaption(ByVal zero As IntPtr, ByVal lpWindowName As String) As IntPtr
     End Function
 
+    Public Delegate Function EnumWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As IntPtr) As Boolean
+
+    ''' <summary>
+    ''' user32 EnumWindows, GetWindowText and GetWindowThreadProcessId: the top-level windows, a
+    ''' window's caption and the id of the process that owns it.
+    ''' </summary>
+    <DllImport("user32", EntryPoint:="EnumWindows", SetLastError:=True)>
+    Public Function EnumWindows(ByVal lpEnumFunc As EnumWindowsProc, ByVal lParam As IntPtr) As Boolean
+    End Function
+
+    <DllImport("user32", EntryPoint:="GetWindowText", CharSet:=CharSet.Auto, SetLastError:=True)>
+    Public Function GetWindowText(ByVal hWnd As IntPtr, ByVal lpString As StringBuilder, ByVal nMaxCount As Integer) As Integer
+    End Function
+
+    <DllImport("user32", EntryPoint:="GetWindowThreadProcessId", SetLastError:=True)>
+    Public Function GetWindowThreadProcessId(ByVal hWnd As IntPtr, ByRef lpdwProcessId As Integer) As Integer
+    End Function
+
     <DllImport("user32", EntryPoint:="ShowWindow", SetLastError:=True)>
     Public Function ShowWindow(ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
     End Function

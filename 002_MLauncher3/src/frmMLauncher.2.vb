@@ -460,7 +460,7 @@ Partial Public Class frmMLauncher
 
         frmMessage.Show()
         ottServices(servicecode).pid = LaunchWebDriverService()
-        LaunchWebDriver(strBrowser, strUrl)
+        LaunchWebDriver(strBrowser, strUrl, False, bhelper)
         frmMessage.Hide()
 
     End Sub

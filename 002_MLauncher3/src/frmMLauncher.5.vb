@@ -126,8 +126,15 @@ Partial Public Class frmMLauncher
         Pellatra_FreeMovie()
     End Sub
 
+    ' The code typed signs the TV of the room (on an admin PC, of the room number typed) in to Netflix: the room's
+    ' ticket, noted for that room, opens the TV sign-in page in the helper window, where the code is entered.
     Private Sub pbNFHelper_Click(sender As Object, e As EventArgs) Handles pbNFHelper.Click
-        FrmNFhelper.ShowDialog()
+        If FrmNFhelper.ShowDialog() <> DialogResult.OK Then Return
+        Dim index As Integer = FindServicebytag("Netflix")
+        ottServices(index).PinRoomNumber = IIf(bisAdmin, FrmNFhelper.RNValue, strRoom_Number)
+        If Not getTicketandPing(index, False, "", ottServices(index).PinRoomNumber) Then Return
+        LaunchCookieSite("Netflix", strNetflixUrl & "/tv8", 1, True)
+        FrmNFhelper.SignInTv(driverInstance)
     End Sub
 
     ''' <summary>

@@ -1,10 +1,12 @@
 """Stand-in for the vendor's launcher service used by MLauncher2 (002_MLauncher3): the room's configuration
 (API5002.php, as response headers), registration (API5003-5007), tickets (API6009), the state, lock and log
 calls (API6010-6013), the event coupons (API6020-6022), the news (API6030), the adult channel's API_1303.php,
-the runwc page, the pages the launcher's buttons open, small generated PNG images and the two remote support tools
-(/download/remote1.zip, remote2.zip: remotesupport.cs built into remoteN.exe and zipped on first request).
+the runwc page, the pages the launcher's buttons open, Netflix's TV sign-in page (the code helper's), small generated
+PNG images and the two remote support tools (/download/remote1.zip, remote2.zip: remotesupport.cs built into
+remoteN.exe and zipped on first request).
 What it keeps (state.json): motels (code -> name, key, passwords, coupon rules, services), rooms (MAC code ->
-motel code, room number, sound settings, services), accounts per service, tickets, coupons and the logs."""
+motel code, room number, sound settings, services, admin PC), accounts per service, tickets, coupons, the TVs signed
+in (tvlogins) and the logs."""
 import json, os, secrets, struct, subprocess, time, zlib, html, urllib.parse
 from routes import route, state, save, hdr, data_dir
 from api_update import HERE, make_zip, download
@@ -225,8 +227,10 @@ def ticket(req):
     account = next((a for a in free if a["id"] == f.get("userid")), free[0])
     st["seq"] = st.get("seq", 0) + 1
     seqid = str(st["seq"])
+    # extra: the room whose TV the ticket signs in (the Netflix code helper); else the PC's own room
     st["tickets"][seqid] = {"mac": mac, "service": service, "account": account["id"], "state": "Y",
-                            "since": now(), "seen": now(), "token": secrets.token_hex(8)}
+                            "since": now(), "seen": now(), "token": secrets.token_hex(8),
+                            "room": f.get("extra") or st["rooms"][mac]["room"]}
     save()
     url = BASE + "/svc/" + SERVICES.get(service, (service.lower(),))[0]
     context = {"sessions": {"url": url, "clip": url, "mainkey": "pcott_session", "removekey": "ott.example",
@@ -375,7 +379,10 @@ def launch(req):
     prefix, title = SERVICES.get(site, (site.lower(), PAGES["wavveontitle"] if site == "Wavveon" else site))
     if q.get("cmd") != "runwc" or not site:
         return 404, [], "unknown command"
-    target = BASE + "/svc/" + prefix + "?" + urllib.parse.urlencode({"ticket": q.get("nickname", ""), "clip": q.get("clip", "")})
+    home, clip = BASE + "/svc/" + prefix, q.get("clip", "")
+    # a clip on the service's own site (its TV sign-in page) opens that page with the ticket
+    target = (clip + "?" + urllib.parse.urlencode({"ticket": q.get("nickname", "")}) if clip.startswith(home + "/") else
+              home + "?" + urllib.parse.urlencode({"ticket": q.get("nickname", ""), "clip": clip}))
     if q.get("nickname"):
         t = seeded()["tickets"].get(q["nickname"])
         if not t or t["service"] != site or not ticket_active(t, seeded()):
@@ -398,6 +405,29 @@ def service_page(req):
     return page(title, body + (p("재생: " + req.query["clip"]) if req.query.get("clip") else ""))
 
 
+@route("/svc/netflix/tv8")
+def tv_signin(req):
+    """Netflix's TV sign-in page, opened with a ticket: the code a TV shows (eight digits) signs that TV in to the
+    ticket's account; tvlogins keeps the code, the room the ticket was taken for and the account. The answer is
+    #result, of class "ok" when the TV is signed in."""
+    st, f = seeded(), req.form
+    title = SERVICES["Netflix"][1]
+    if req.method != "POST":
+        return page(title, '<form method="post"><input type="hidden" name="ticket" value="%s"><input name="code">'
+                    '<button type="submit">계속</button></form>' % html.escape(req.query.get("ticket", "")))
+    t = st["tickets"].get(f.get("ticket", ""))
+    if not t or t["service"] != "Netflix" or not ticket_active(t, st):
+        said, ok = "이용권이 없습니다. 런처에서 다시 실행하세요.", False
+    elif not (len(f.get("code", "")) == 8 and f["code"].isdigit()):
+        said, ok = "TV에 표시된 8자리 코드를 입력하세요.", False
+    else:
+        st.setdefault("tvlogins", []).append({"code": f["code"], "room": t["room"], "account": t["account"],
+                                              "mac": t["mac"], "time": now()})
+        save()
+        said, ok = "%s호 TV가 넷플릭스에 로그인되었습니다." % t["room"], True
+    return page(title, '<p id="result" class="%s">%s</p>' % ("ok" if ok else "refused", html.escape(said)))
+
+
 @route("/ctv/channel.php")
 def ctv(req):
     q, st = req.query, seeded()
@@ -409,7 +439,7 @@ def ctv(req):
 
 @route("/admin.php")
 def admin(req):
-    """The motel's admin page for a room: turns the room's services on and off."""
+    """The motel's admin page for a room: turns the room's services on and off, and marks the motel's admin PC."""
     st = seeded()
     mac = req.query.get("id", "")
     room = st["rooms"].get(mac)
@@ -418,10 +448,12 @@ def admin(req):
     all_services = st["motels"][room["code"]]["services"]
     if req.method == "POST":
         room["services"] = [s for s in all_services if req.form.get(s) == "Y"]
+        room["admin"] = req.form.get("admin") == "Y"
         room["changed"] = True
         save()
     boxes = "".join('<label><input type="checkbox" name="%s" value="Y"%s>%s</label><br>'
                     % (s, " checked" if s in room["services"] else "", s) for s in all_services)
+    boxes += '<label><input type="checkbox" name="admin" value="Y"%s>관리자 PC</label><br>' % (" checked" if room.get("admin") else "")
     return page(PAGES["admintitle"], '<form method="post">%s<button type="submit">저장</button></form>' % boxes)
 
 
