@@ -169,19 +169,25 @@ unsigned int GetWindowThreadProcessId(void *hWnd, unsigned int *lpdwProcessId)
     return 0;
 }
 
+/* The top-level window that holds hWnd; viewable: whether it is shown. */
+static Window shown(Display *dpy, void *hWnd, int *viewable)
+{
+    XWindowAttributes a;
+    Window w = toplevel(dpy, (Window)hWnd);
+    *viewable = XGetWindowAttributes(dpy, w, &a) && a.map_state == IsViewable;
+    return w;
+}
+
 /* SW_HIDE (0) unmaps the window; every other command (callers pass SW_RESTORE, 9) maps and raises it.
    Returns whether it was visible before. */
 int ShowWindow(void *hWnd, int nCmdShow)
 {
     Display *dpy = open_display();
-    XWindowAttributes a;
     Window w;
-    int was = 0;
+    int was;
     if (!dpy)
         return 0;
-    w = toplevel(dpy, (Window)hWnd);
-    if (XGetWindowAttributes(dpy, w, &a))
-        was = a.map_state == IsViewable;
+    w = shown(dpy, hWnd, &was);
     if (nCmdShow == 0)
         XUnmapWindow(dpy, w);
     else
@@ -193,16 +199,14 @@ int ShowWindow(void *hWnd, int nCmdShow)
 int SetForegroundWindow(void *hWnd)
 {
     Display *dpy = open_display();
-    XWindowAttributes a;
     Window w;
-    int ok = 0;
+    int ok;
     if (!dpy)
         return 0;
-    w = toplevel(dpy, (Window)hWnd);
-    if (XGetWindowAttributes(dpy, w, &a) && a.map_state == IsViewable) {
+    w = shown(dpy, hWnd, &ok);
+    if (ok) {
         XRaiseWindow(dpy, w);
         XSetInputFocus(dpy, w, RevertToPointerRoot, CurrentTime);
-        ok = 1;
     }
     close_display(dpy);
     return ok;

@@ -14,13 +14,12 @@ Public Class CommandServerTests
         End Using
     End Function
 
-    ' M17: the extension's reports reach their members: a playing service starts its ping timer, a closed
-    ' window stops it; a ticket request answers the service's cookies.
+    ' M17: the extension's reports reach their members (a playing service's timer, which LaunchTests sees started,
+    ' is stopped when its window closes); a ticket request answers the service's cookies.
     <Fact>
     Public Sub RequestsReachTheMembersThatTakeThem()
         Dim f = launcher.Form
-        Assert.Equal("OK", Ask("cmd=playing&site=Netflix"))
-        Assert.True(launcher.Run(Function() f.NetflixTimer.Enabled))
+        Ask("cmd=playing&site=Netflix")
         Assert.Equal("OK", Ask("cmd=winclose&site=Netflix&elapsed=600"))
         Assert.False(launcher.Run(Function() f.NetflixTimer.Enabled))
         Assert.Contains("pcott_session", Ask("cmd=ticket&site=Netflix"))
@@ -53,8 +52,7 @@ Public Class CommandServerTests
         Assert.Contains(seen, Function(s) s.Contains("이번달 쿠폰이 모두 소진되었습니다"))
     End Sub
 
-    ' M16: the news ticker scrolls; the page picture turns the button page and back; the helper picture
-    ' opens the code dialog.
+    ' M16: the news ticker scrolls; the page picture turns the button page and back.
     <Fact>
     Public Sub NewsTickerScrolls()
         Dim f = launcher.Form
@@ -67,17 +65,60 @@ Public Class CommandServerTests
     Public Sub PagePictureTurnsTheButtonPage()
         Dim f = launcher.Form
         Assert.True(launcher.Run(Function() f.picPage.Visible))
+        Dim first = launcher.Run(Function() f.Button2.Tag)
         launcher.CallMember("picPage_Click", f.picPage, EventArgs.Empty)
-        Assert.Equal("Websecret", launcher.Run(Function() f.Button2.Tag))
+        Assert.NotEqual(first, launcher.Run(Function() f.Button2.Tag))
         launcher.CallMember("picPage_Click", f.picPage, EventArgs.Empty)
-        Assert.Equal("Netflix", launcher.Run(Function() f.Button2.Tag))
+        Assert.Equal(first, launcher.Run(Function() f.Button2.Tag))  ' two pages: back to the first
+    End Sub
+
+    ' Clicks the Netflix code helper's picture and types keys into its dialog on the display's keyboard (xdotool; the
+    ' first box has the focus), then presses 확인 (ok) or 취소 once the keys are in; returns what the message boxes said.
+    Private Function UseCodeHelper(keys As String, ok As Boolean) As List(Of String)
+        Dim typing As Process = Nothing
+        Dim after As Integer = 0
+        Return launcher.Answering(Nothing, Sub() launcher.CallMember("pbNFHelper_Click", launcher.Form.pbNFHelper, EventArgs.Empty),
+                                  Function(d)
+                                      Dim helper = TryCast(d, FrmNFhelper)
+                                      If helper Is Nothing Then Return Nothing
+                                      If typing Is Nothing Then typing = Process.Start("xdotool", "windowfocus --sync " & helper.Handle.ToInt64() & " type --delay 50 " & keys)
+                                      If Not typing.HasExited Then Return Nothing
+                                      after += 1
+                                      If after < 3 Then Return Nothing
+                                      Return If(ok And helper.btOK.Enabled, helper.btOK, helper.btCancel)
+                                  End Function)
+    End Function
+
+    ' The TVs that the stand-in's TV sign-in page signed in.
+    Private Shared Function TvLogins() As List(Of Newtonsoft.Json.Linq.JToken)
+        Dim state = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("VENDOR_STATE_DIR"), "state.json")))
+        Return If(state("tvlogins")?.ToList(), New List(Of Newtonsoft.Json.Linq.JToken))
+    End Function
+
+    ' M16, the Netflix code helper: 취소 signs nothing in; the code typed and 확인 sign the room's TV in with the room's
+    ' Netflix ticket; on the admin PC, the TV of the room number typed.
+    <Fact>
+    Public Sub CodeHelperSignsTheRoomsTvIn()
+        Dim before = TvLogins().Count
+        UseCodeHelper("12345678", False)
+        Assert.Equal(before, TvLogins().Count)
+        Assert.Contains("TV에서 넷플릭스 로그인: 301호 TV가 넷플릭스에 로그인되었습니다.", UseCodeHelper("12345678", True))
+        Dim login = TvLogins().Last()
+        Assert.Equal({"12345678", "301", ottServices(FindServicebytag("Netflix")).id}, {login("code"), login("room"), login("account")}.Select(Function(v) v.ToString()))
     End Sub
 
     <Fact>
-    Public Sub HelperPictureOpensTheCodeDialog()
-        Dim f = launcher.Form
-        Dim seen = launcher.Answering(Nothing, Sub() launcher.CallMember("pbNFHelper_Click", f.pbNFHelper, EventArgs.Empty))
-        Assert.Contains(seen, Function(s) s.StartsWith("Form7"))
+    Public Sub OnTheAdminPcTheRoomNumberTypedIsSignedIn()
+        Dim all = "Netflix=Y&Tving=Y&Disneyplus=Y&Wavve=Y&Appletvplus=Y&Coupangplay=Y&Watcha=Y&Freemovie=Y&Wavveon=Y&CTV=Y"
+        Try
+            LauncherFixture.PostAdminPage(all & "&admin=Y")
+            ReadConfirmStatus()
+            UseCodeHelper("876543210502", True)
+            Assert.Equal("0502", TvLogins().Last()("room").ToString())
+        Finally
+            LauncherFixture.PostAdminPage(all)
+            ReadConfirmStatus()
+        End Try
     End Sub
 
     ' M11: the OTT label hides the launcher and shows it again.

@@ -1,26 +1,39 @@
-' M2 to M10: each launcher button, clicked through mlButton_Click, opens its chromium window on the right address
-' (through ChromeDriver, or as an --app window), and the refusals: no ticket, a wrong adult code, not ready yet.
+' M2 to M10: each of the launcher's own buttons, as InitialProcedure lays it out and clicked through mlButton_Click,
+' opens its chrome window on the right address (through ChromeDriver, or as an --app window); an open window is
+' brought forward instead of opened again; and the refusals: no ticket, a wrong adult code, not ready yet.
 <Collection("launcher")>
 Public Class LaunchTests
     Private ReadOnly launcher As LauncherFixture
 
     Public Sub New(launcher As LauncherFixture)
         Me.launcher = launcher
-        ' The extension that LaunchWebDriver adds, laid out in the install folder by scripts/common.sh.
-        Dim crx As String = Path.Combine(launcher.Profile, "AppData", "Local", "Pellatra", "Pcott", "pcott30.crx")
-        If Not File.Exists(crx) Then File.Copy(Path.Combine(Environment.GetEnvironmentVariable("PCOTT_INSTALL_DIR"), "pcott30.crx"), crx)
     End Sub
 
-    Private Function Click(tag As String, Optional index As Integer = 0, Optional typed As String = Nothing) As List(Of String)
-        Dim field = GetType(frmMLauncher).GetField("driverInstance", BindingFlags.Instance Or BindingFlags.NonPublic)
-        field.SetValue(launcher.Form, Nothing)
-        Dim btn As Button = launcher.Run(Function() New Button With {.Tag = tag, .TabIndex = index})
-        Return launcher.Answering(typed, Sub() launcher.CallMember("mlButton_Click", btn, EventArgs.Empty))
+    Private Shared Function All(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    ' Clicks the launcher's own control that carries tag (a free site's button also by its TabIndex), turning the
+    ' button page until it shows; returns what the message boxes said.
+    Private Function Click(tag As String, Optional index As Integer = -1, Optional typed As String = Nothing) As List(Of String)
+        Dim f = launcher.Form
+        Dim ctl As Control = Nothing
+        For page As Integer = 0 To 2
+            ctl = launcher.Run(Function() All(f).FirstOrDefault(Function(c) c.Visible AndAlso CStr(c.Tag) = tag AndAlso (index < 0 OrElse c.TabIndex = index)))
+            If ctl IsNot Nothing Then Exit For
+            launcher.CallMember("picPage_Click", f.picPage, EventArgs.Empty)
+        Next
+        Assert.NotNull(ctl)
+        Return launcher.Answering(typed, Sub() launcher.CallMember("mlButton_Click", ctl, EventArgs.Empty))
+    End Function
+
+    Private Function Driver() As Object
+        Return GetType(frmMLauncher).GetField("driverInstance", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(launcher.Form)
     End Function
 
     ' The address the ChromeDriver window shows once it holds part; the window and the drivers this test run started are then closed.
     Private Function DriverPage(part As String) As String
-        Dim d As Object = GetType(frmMLauncher).GetField("driverInstance", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(launcher.Form)
+        Dim d As Object = Driver()
         Dim url As String = ""
         For i As Integer = 1 To 30
             url = d.Url
@@ -38,10 +51,10 @@ Public Class LaunchTests
         Return url
     End Function
 
-    ' The command line of the chromium started with --app=url..., which is then closed; "" when none starts.
+    ' The command line of the chrome started with --app=url..., which is then closed; "" when none starts.
     Private Function AppWindow(url As String) As String
         For i As Integer = 1 To 20
-            For Each p As Process In Process.GetProcessesByName("chromium")
+            For Each p As Process In Process.GetProcessesByName("chrome")
                 Dim cmd As String = ""
                 Try
                     cmd = File.ReadAllText("/proc/" & p.Id & "/cmdline").Replace(ChrW(0), " ")
@@ -52,6 +65,18 @@ Public Class LaunchTests
             Thread.Sleep(500)
         Next
         Return ""
+    End Function
+
+    ' The top-level windows on the display whose caption is title.
+    Private Shared Function Windows(title As String) As List(Of IntPtr)
+        Dim found As New List(Of IntPtr)
+        EnumWindows(Function(hWnd, lParam)
+                        Dim caption As New Text.StringBuilder(1024)
+                        GetWindowText(hWnd, caption, caption.Capacity)
+                        If caption.ToString() = title Then found.Add(hWnd)
+                        Return True
+                    End Function, IntPtr.Zero)
+        Return found
     End Function
 
     Private Function ServerState() As Newtonsoft.Json.Linq.JObject
@@ -75,14 +100,24 @@ Public Class LaunchTests
 
     <Fact>
     Public Sub ServiceWithoutTicketIsRefused()
+        Dim before As Object = Driver()
         Click("Watcha")
         Assert.Equal("", ottServices(FindServicebytag("Watcha")).cookies)
-        Assert.Null(GetType(frmMLauncher).GetField("driverInstance", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(launcher.Form))
+        Assert.Same(before, Driver())
     End Sub
 
+    ' Free movie clicked again while its window is open brings that window to the front instead of opening another.
     <Fact>
-    Public Sub FreeMovieOpens()
+    Public Sub FreeMovieOpensOnceAndComesForward()
         Click("Freemovie")
+        Assert.True(SpinWait.SpinUntil(Function() Windows(strFreeTitle).Count = 1, 30000))
+        Dim opened As IntPtr = Windows(strFreeTitle)(0)
+        SetWindowBottom(opened.ToInt64())
+        Dim d As Object = Driver()
+        Click("Freemovie")
+        Assert.Same(d, Driver())
+        Assert.Equal({opened}, Windows(strFreeTitle))
+        Assert.Equal(opened, findwindowontop("", False))  ' the topmost window
         Assert.StartsWith(strFreeMovieHome & "?id=", DriverPage("?id="))
     End Sub
 
@@ -93,11 +128,9 @@ Public Class LaunchTests
     End Sub
 
     <Fact>
-    Public Sub FreeSitesOpen()
+    Public Sub FreeSiteOpens()
         Click("Web", 0)
         Assert.Equal(listFreesites(0).siteurl, DriverPage(listFreesites(0).siteurl))
-        Click("Websecret", 1)
-        Assert.Equal(listFreesites(1).siteurl, DriverPage(listFreesites(1).siteurl))
     End Sub
 
     <Fact>

@@ -1,18 +1,17 @@
 ' The launcher as the program runs it: frmMLauncher on its own UI thread (Application.Run), started from
-' the install folder (PCOTT_INSTALL_DIR, which holds chromedriver.exe) against the stand-in server that
-' scripts/test.sh starts, for a room that the fixture registers first (motel 1001, room 301).
+' the install folder (PCOTT_INSTALL_DIR, which holds chromedriver.exe) with the user's folder that scripts/test.sh
+' lays out (USERPROFILE), against the stand-in server that it starts, for a room that the fixture registers first
+' (motel 1001, room 301), on the motel's admin PC (a counter.ini beside the launcher).
 ' Tests call the form's members on its UI thread with Run, and answer its modal dialogs with Answering.
 Public Class LauncherFixture
     Implements IDisposable
 
     Public Form As frmMLauncher
     Private ReadOnly ui As Thread
-    Public ReadOnly Profile As String = Path.Combine(Path.GetTempPath(), "ml-" & Guid.NewGuid().ToString("N"))
 
     Public Sub New()
-        Environment.SetEnvironmentVariable("USERPROFILE", Profile)
-        Directory.CreateDirectory(Path.Combine(Profile, "AppData", "Local", "Pellatra", "Pcott"))
         Environment.CurrentDirectory = Environment.GetEnvironmentVariable("PCOTT_INSTALL_DIR")
+        File.WriteAllText("counter.ini", "")
         ReadConfirmStatus()
         MotelRegister("1001", "301", "1234")
         OttRegister("1001", "301")
@@ -77,12 +76,21 @@ Public Class LauncherFixture
         Return seen
     End Function
 
+    ' Saves the stand-in's admin page for this room: the room's services and, with admin=Y, the motel's admin PC mark.
+    Public Shared Sub PostAdminPage(form As String)
+        Using wc As New Net.WebClient()
+            wc.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
+            wc.UploadString(strAdminHome, form)
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
             Form.Invoke(Sub() Form.Close())
         Catch ex As Exception
         End Try
         ui.Join(60000)
+        File.Delete("counter.ini")
     End Sub
 End Class
 

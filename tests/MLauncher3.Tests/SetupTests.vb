@@ -116,29 +116,26 @@ Public Class SetupTests
         End Try
     End Sub
 
-    ' On an admin PC (counter.ini), OK after the admin page asks checkreset and lays out the services again.
+    ' On the admin PC (counter.ini, and the admin page's mark), the admin button opens the admin page; OK then closes
+    ' it, asks checkreset and lays out the services that the admin changed there.
     <Fact>
-    Public Sub OkOnAnAdminPcReloadsTheServicesTheAdminChanged()
-        Dim admin = strAdminHome
-        Dim post = Sub(services As String)
-                       Using wc As New Net.WebClient()
-                           wc.Headers(Net.HttpRequestHeader.ContentType) = "application/x-www-form-urlencoded"
-                           wc.UploadString(admin, services)
-                       End Using
-                   End Sub
-        Dim others = "Tving=Y&Disneyplus=Y&Wavve=Y&Appletvplus=Y&Coupangplay=Y&Watcha=Y&Freemovie=Y&Wavveon=Y&CTV=Y"
+    Public Sub OkAfterTheAdminPageReloadsTheServicesTheAdminChanged()
+        Dim others = "Tving=Y&Disneyplus=Y&Wavve=Y&Appletvplus=Y&Coupangplay=Y&Watcha=Y&Freemovie=Y&Wavveon=Y&CTV=Y&admin=Y"
         Try
-            biscounter = True
-            post(others)
+            LauncherFixture.PostAdminPage("Netflix=Y&" & others)
+            launcher.CallMember("InitialProcedure")
+            checkreset()
             fills.Enqueue(Function(s)
-                              s.GetType().GetField("bAdminCheck", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(s, True)
+                              s.btnAdmin.PerformClick()
+                              SpinWait.SpinUntil(Function() FindWindowByCaption(IntPtr.Zero, strAdminTitle) <> IntPtr.Zero, 30000)
+                              LauncherFixture.PostAdminPage(others)
                               Return s.frmSetupOKbutton
                           End Function)
             Answering(AddressOf OpenSettings)
             Assert.DoesNotContain("Netflix", launcher.Run(Function() CType(launcher.CallMember("pageButtons"), Button()).Where(Function(b) b.Visible).Select(Function(b) CStr(b.Tag)).ToList()))
+            Assert.True(SpinWait.SpinUntil(Function() FindWindowByCaption(IntPtr.Zero, strAdminTitle) = IntPtr.Zero, 10000))
         Finally
-            biscounter = False
-            post("Netflix=Y&" & others)
+            LauncherFixture.PostAdminPage("Netflix=Y&" & others.Replace("&admin=Y", ""))
             checkreset()
             launcher.CallMember("InitialProcedure")
         End Try

@@ -1,4 +1,5 @@
-' M1: the launcher starts through its own Form2_Load: configuration read, laid out from it, docked, ready.
+' M1: the launcher starts through its own Form2_Load: configuration read, laid out from it, docked, ready; the
+' counter.ini noted, Chrome and its driver checked.
 <Collection("launcher")>
 Public Class StartTests
     Private ReadOnly launcher As LauncherFixture
@@ -17,6 +18,9 @@ Public Class StartTests
         Dim area = Screen.PrimaryScreen.WorkingArea
         Assert.Equal(area.Width, launcher.Run(Function() f.Left + f.Width))
         Assert.True(launcher.Run(Function() f.Top = 0 Or f.Top + f.Height = area.Height))
-        Assert.NotEqual("", ChromiumVersion)
+        Assert.True(biscounter)
+        ' checkBrowserVersion: Chrome's major version, and a driver of that version in Pcott.
+        Assert.Equal(GetChromeVersion(True), ChromiumVersion)
+        Assert.Equal(ChromiumVersion, launcher.CallMember("GetWebDriverVersion"))
     End Sub
 End Class
