@@ -66,9 +66,9 @@ lay_out() {  # the install folder with the built programs, and the user's profil
   for d in 001_UpdateMlauncher 002_MLauncher3 003_UpdateCDriver; do
     [ -d "$REPO/$d/src/bin/Release" ] && cp -f "$REPO/$d/src/bin/Release/"*.{exe,dll,so} "$INSTALL/" 2>/dev/null || true
   done
-  # the browser extension stand-in, packed, where LaunchWebDriver looks for it (and in the install folder, for the tests)
+  # the browser extension stand-in, packed, where LaunchWebDriver looks for it
   ext=$(mktemp -d) && cp -r "$REPO/stubs/extension" "$ext/pcott30" && mkdir -p "$PROFILE/AppData/Local/Pellatra/Pcott"
   "$REPO/scripts/chrome" --headless --user-data-dir="$ext/profile" --pack-extension="$ext/pcott30" >/dev/null 2>&1
-  cp -f "$ext/pcott30.crx" "$PROFILE/AppData/Local/Pellatra/Pcott/" && cp -f "$ext/pcott30.crx" "$INSTALL/" && rm -rf "$ext"
+  cp -f "$ext/pcott30.crx" "$PROFILE/AppData/Local/Pellatra/Pcott/" && rm -rf "$ext"
   [ -f "$INSTALL/chromedriver.exe" ] || mcs -nologo -out:"$INSTALL/chromedriver.exe" "$REPO/stubs/server/chromedriver.cs"
 }
