@@ -750,19 +750,29 @@ Partial Public Module PellaTra_Library
     End Sub
 
     ''' <summary>
-    ''' Returns the id of the first process whose name contains browsername and whose main window
-    ''' title contains any of the comma-separated fragments in title, ignoring case, or 0 if none
+    ''' Returns the id of the first process whose name contains browsername and whose window
+    ''' captions contain any of the comma-separated fragments in title, ignoring case, or 0 if none
     ''' does.
     ''' </summary>
     Public Function findServiceWindow(ByRef title As String, ByRef browsername As String) As UInt32
         Dim processList As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcesses()
+        ' Each process's window captions, one a line, read from the display.
+        Dim captions As New Dictionary(Of Integer, String)
+        EnumWindows(Function(hWnd, lParam)
+                        Dim caption As New StringBuilder(1024)
+                        Dim wpid As Integer
+                        GetWindowText(hWnd, caption, caption.Capacity)
+                        GetWindowThreadProcessId(hWnd, wpid)
+                        captions(wpid) = If(captions.ContainsKey(wpid), captions(wpid) & vbLf, "") & caption.ToString()
+                        Return True
+                    End Function, IntPtr.Zero)
         ' title is split into a local array, so the caller's title string is never changed by the
         ' lowering below.
         Dim tittles As String() = title.Split(",")
         For idx As Integer = 0 To processList.Length - 1
             Dim pname As String = processList(idx).ProcessName.ToLower
-            Dim ptitle As String = processList(idx).MainWindowTitle.ToLower
             Dim pid As Integer = processList(idx).Id
+            Dim ptitle As String = If(captions.ContainsKey(pid), captions(pid), "").ToLower
             ' browsername is ByRef, so the caller's variable is left lower-cased after the call.
             browsername = browsername.ToLower
             For idy As Integer = 0 To tittles.Length - 1

@@ -66,12 +66,14 @@ Partial Public Module PellaTra_Library
     End Sub
 
     ''' <summary>
-    ''' Ends every process of the image name (for example "chromedriver.exe"), ignoring failures.
+    ''' Ends every process of the image name (for example "chromedriver.exe"), ignoring failures. A
+    ''' process is matched by the file name of its ProcessName, which Mono gives as the binary's path
+    ''' for a process it started.
     ''' </summary>
     Public Sub killProcessSilently(name As String)
-        For Each p As Process In Process.GetProcessesByName(Path.GetFileNameWithoutExtension(name))
+        For Each p As Process In Process.GetProcesses()
             Try
-                p.Kill()
+                If String.Equals(Path.GetFileName(p.ProcessName), Path.GetFileNameWithoutExtension(name), StringComparison.OrdinalIgnoreCase) Then p.Kill()
             Catch ex As Exception
             End Try
         Next
@@ -94,14 +96,14 @@ Partial Public Module PellaTra_Library
     End Function
 
     ''' <summary>
-    ''' Ends the browser and driver processes started since the launcher booted (MainBootingTime);
-    ''' the launcher itself goes on running.
+    ''' Ends the browser and driver processes started since the launcher booted (MainBootingTime),
+    ''' matched as in killProcessSilently; the launcher itself goes on running.
     ''' </summary>
     Public Sub killMySelf()
         Dim names As String() = {Path.GetFileNameWithoutExtension(getBrowserPath()), "chromedriver"}
         For Each p As Process In Process.GetProcesses()
             Try
-                If Array.IndexOf(names, p.ProcessName) >= 0 AndAlso p.StartTime > MainBootingTime Then p.Kill()
+                If Array.IndexOf(names, Path.GetFileName(p.ProcessName)) >= 0 AndAlso p.StartTime > MainBootingTime Then p.Kill()
             Catch ex As Exception
             End Try
         Next

@@ -25,6 +25,24 @@ Public Class CommandServerTests
         Assert.Contains("pcott_session", Ask("cmd=ticket&site=Netflix"))
     End Sub
 
+    ' M17: a title played (cookiesite) while the service's window is open takes that window's place: one is left.
+    <Fact>
+    Public Sub PlayingAnotherTitleLeavesOneWindow()
+        Dim title = ottServices(FindServicebytag("Tving")).sitekname
+        Dim onlyWindowsProcess = Function()  ' 0 unless exactly one window has the caption (X reuses window ids)
+                                     Dim found = LaunchTests.Windows(title)
+                                     Dim pid As Integer = 0
+                                     If found.Count = 1 Then GetWindowThreadProcessId(found(0), pid)
+                                     Return pid
+                                 End Function
+        Dim open As Integer = 0
+        For i = 1 To 2
+            Assert.Equal("OK", Ask("cmd=cookiesite&site=Tving&clip=https://ott.example/svc/tving/title/" & i))
+            Assert.True(SpinWait.SpinUntil(Function() Not {0, open}.Contains(onlyWindowsProcess()), 30000))
+            open = onlyWindowsProcess()
+        Next
+    End Sub
+
     <Fact>
     Public Sub UnknownRequestIsNotFound()
         Dim ex = Assert.Throws(Of Net.WebException)(Sub() Ask("cmd=nothing"))

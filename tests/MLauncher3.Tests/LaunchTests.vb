@@ -68,7 +68,7 @@ Public Class LaunchTests
     End Function
 
     ' The top-level windows on the display whose caption is title.
-    Private Shared Function Windows(title As String) As List(Of IntPtr)
+    Friend Shared Function Windows(title As String) As List(Of IntPtr)
         Dim found As New List(Of IntPtr)
         EnumWindows(Function(hWnd, lParam)
                         Dim caption As New Text.StringBuilder(1024)
