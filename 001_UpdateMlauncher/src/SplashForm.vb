@@ -228,6 +228,7 @@ Partial Public Class SplashForm
                 Response.Close()
                 Request = Nothing
             Catch ex As Exception
+                If Response IsNot Nothing Then Response.Close()
                 Request = Nothing
             End Try
         Catch ex As Exception
@@ -271,7 +272,7 @@ Partial Public Class SplashForm
 
         If File.Exists(strPcottapppath) Then
 
-            If FileVersionInfo.GetVersionInfo(strPcottapppath).FileVersion < strInstalledVersion Then
+            If strInstalledVersion <> "" AndAlso New Version(FileVersionInfo.GetVersionInfo(strPcottapppath).FileVersion) < New Version(strInstalledVersion) Then
                 checkLocalversion = True
             Else
                 checkLocalversion = False
@@ -387,6 +388,9 @@ Partial Public Class SplashForm
         End If
 
         bExecutableinLocal = CopyExecutable(strPcottdirpath, justcopied)
+        If Not File.Exists(strPcottapppath) And Not File.Exists(strinstalledapppath) Then
+            Return
+        End If
 
         Dim localvinfo As FileVersionInfo
         Dim strVersionofLocal As String
@@ -400,7 +404,7 @@ Partial Public Class SplashForm
 
         Console.WriteLine("4 {0}", Now)
 
-        If strServerVersion > strVersionofLocal Then
+        If New Version(strServerVersion) > New Version(strVersionofLocal) Then
             Try
                 If bBrowserOttExtensionInstalled And (PcottUpdateFile.chrome_ott <> "") Then
                     If Not DownAndReplace(PcottUpdateFile.chrome_ott, strBrowserOttPath) Then
@@ -471,11 +475,14 @@ Partial Public Class SplashForm
                     Return False
                 End If
             Next
-            For Each e In zip
-                e.Extract(targetdir, ExtractExistingFileAction.OverwriteSilently)
-            Next
-            zip.Dispose()
-            File.Delete(strTempFileName)
+            Try
+                For Each e In zip
+                    e.Extract(targetdir, ExtractExistingFileAction.OverwriteSilently)
+                Next
+            Finally
+                zip.Dispose()
+                File.Delete(strTempFileName)
+            End Try
         Catch ex As Exception
             Return False
         End Try
@@ -494,7 +501,7 @@ Partial Public Class SplashForm
 
         Dim processList As Process() = System.Diagnostics.Process.GetProcessesByName("Mlauncher2")
         Dim k As Integer = 0
-        While k <= 0
+        While k <= 0 AndAlso PellatraProcess IsNot Nothing AndAlso Not PellatraProcess.HasExited
             System.Threading.Thread.Sleep(100)
             System.Windows.Forms.Application.DoEvents()
             k = System.Diagnostics.Process.GetProcessesByName("Mlauncher2").Count

@@ -33,11 +33,11 @@ Public Class FrmNFhelper
     ' PIN 번호에 숫자만 입력할 수 있게 함
     Private Sub TextPin1_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) _
         Handles TextPin4.KeyPress, TextPin3.KeyPress, TextPin2.KeyPress, TextPin8.KeyPress, TextPin7.KeyPress, TextPin6.KeyPress, TextPin5.KeyPress, TextPin1.KeyPress
-        ' Control characters such as Backspace pass through; anything else that is not a digit is
-        ' discarded.
+        ' Control characters such as Backspace pass through and keep the focus; anything else that
+        ' is not a digit is discarded.
         If (Char.IsDigit(e.KeyChar) = False) And (Char.IsControl(e.KeyChar) = False) Then
             e.Handled = True
-        Else
+        ElseIf Char.IsDigit(e.KeyChar) Then
             ' Focus follows tab order, so TextPin8 (tab 8) hands off to TextRN1 (tab 9), and
             ' TextRN4 hands off to btOK.
             Me.GetNextControl(DirectCast(sender, Control), True).Focus()
@@ -70,11 +70,11 @@ Public Class FrmNFhelper
         End If
 
         ' The dialog sits directly above the launcher. With the launcher at Top 100 and a height
-        ' of 133, the result is -33, so the fallback places it at the launcher's height instead.
+        ' of 133, the result is -33, so the fallback places it directly below the launcher instead.
         Me.Left = frmMLauncher.Left
         Me.Top = frmMLauncher.Top - Me.Height
         If Me.Top < 0 Then
-            Me.Top = frmMLauncher.Height
+            Me.Top = frmMLauncher.Top + frmMLauncher.Height
         End If
 
         ' AutoSize must be off first; a single-line TextBox with AutoSize on ignores an explicit

@@ -591,9 +591,8 @@ Partial Public Module PellaTra_Library
 
         For Each tcconn In myConnections
             servername = tcconn.RemoteEndPoint.ToString
-            ' The state name is compared as text, and the port test looks for ":443" anywhere
-            ' after the first character of the endpoint string.
-            If tcconn.State.ToString.ToUpper.Equals("ESTABLISHED") And servername.IndexOf(":443") > 0 Then
+            ' The state name is compared as text, and the endpoint string must end in ":443".
+            If tcconn.State.ToString.ToUpper.Equals("ESTABLISHED") And servername.EndsWith(":443") Then
                 servername = servername.Substring(0, servername.Length - 4)
                 If (cs.Length > 0) Then cs &= ","
                 cs &= servername
@@ -659,6 +658,7 @@ Partial Public Module PellaTra_Library
         Dim sock As TcpClient = New TcpClient
         Try
             sock.Connect(ip, port)
+            sock.Close()
             Console.WriteLine("{0}'s port {1} is open", ip, port)
             Return True
         Catch ex As Exception
@@ -684,8 +684,8 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Public Function getBrowserPolicyForPassword() As Boolean
         Try
-            ' When the value is absent, the default -1 makes the comparison False.
-            Return My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Google\Chrome", "PasswordManagerEnabled", -1) = 0
+            ' When the value or the key is absent, -1 makes the comparison False.
+            Return If(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Policies\Google\Chrome", "PasswordManagerEnabled", -1), -1) = 0
         Catch ex As Exception
             Return False
         End Try
@@ -700,9 +700,8 @@ Partial Public Module PellaTra_Library
         Dim val As Integer = IIf(switch, 0, 1) ' disabled
         Try
             Dim regKey As Microsoft.Win32.RegistryKey
-            ' OpenSubKey returns Nothing when the policy key does not exist, so the key must
-            ' already be present, or the SetValue call fails and the error is only logged.
-            regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(subkey, Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
+            ' CreateSubKey opens the policy key, or creates it when it does not exist yet.
+            regKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(subkey, Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
             regKey.SetValue("PasswordManagerEnabled", val)
             regKey.Close()
         Catch ex As Exception
@@ -789,8 +788,8 @@ Partial Public Module PellaTra_Library
     End Function
 
     ''' <summary>
-    ''' Like findServiceWindow, but collects every matching process id into a fixed 20-slot array
-    ''' instead of stopping at the first match.
+    ''' Like findServiceWindow, but collects every matching process id into an array of 20 slots,
+    ''' grown when more match, instead of stopping at the first match.
     ''' </summary>
     Public Function findServiceWindowEx(ByRef title As String, ByRef browsername As String) As UInt32()
         Dim processList As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcesses()
@@ -808,6 +807,7 @@ Partial Public Module PellaTra_Library
                 If (pname.Contains(browsername) AndAlso ptitle.Contains(tittles(idy))) Then
                     ' A process whose title matches several fragments is stored once per matching
                     ' fragment.
+                    If idx > pids.Length - 1 Then ReDim Preserve pids(idx)
                     pids(idx) = pid
                     idx += 1
                 End If

@@ -499,6 +499,8 @@ Partial Public Module PellaTra_Library
                 End If
             Next
         End If
+        processCollection.Dispose()
+        searcher.Dispose()
     End Sub
 
     '### 2020 0122 - txt파일 다운로드

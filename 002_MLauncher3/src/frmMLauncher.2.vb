@@ -112,11 +112,10 @@ Partial Public Class frmMLauncher
             If (intCouponeLimit <= intUsedCoupone) Then
                 MsgBox("이번달 쿠폰이 모두 소진되었습니다", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "dravorio 이벤트")
             ElseIf intRemainTime <> 0 Then
-                ' Splits the remaining seconds into hours and minutes. For example, 4230 s gives 1
-                ' hour and CInt(630 / 60) = CInt(10.5) = 10, because CInt rounds halves to even;
-                ' 690 s gives 0 hours and 12 minutes.
+                ' Splits the remaining seconds into whole hours and minutes. For example, 4230 s
+                ' gives 1 hour and 10 minutes; 3599 s gives 0 hours and 59 minutes.
                 Dim iHH As Integer = intRemainTime \ 3600
-                Dim iMM As Integer = CInt((intRemainTime Mod 3600) / 60)
+                Dim iMM As Integer = (intRemainTime Mod 3600) \ 60
                 MsgBox(iHH.ToString() & "시간 " & iMM.ToString() & "분 이후에 참여하시기 바랍니다.", MsgBoxStyle.OkOnly + MsgBoxStyle.Information, "dravorio 이벤트")
             End If
 
@@ -417,7 +416,7 @@ Partial Public Class frmMLauncher
             End If       '' If  clip = "" Then
 
             If clip <> "" And ottServices(servicecode).cookieurl <> "" And bLaunchIncognito3 = False Then
-                ottServices(servicecode).cookies.Replace(ottServices(servicecode).cookieurl, clip)
+                ottServices(servicecode).cookies = ottServices(servicecode).cleancookies.Replace(ottServices(servicecode).cookieurl, clip)
             End If
 
             Dim nickname As String = ""

@@ -42,6 +42,7 @@ Partial Public Class frmMLauncher
             If necessaryVersion = "000" Then
                 MsgBox("크롬 브라우저를 설치한 후에 다시 시작하시기 바랍니다.")
                 Me.Close()
+                Return False
             End If
         Catch ex As Exception
 
@@ -281,6 +282,7 @@ Partial Public Class frmMLauncher
             End If
 
         Catch ex As Exception
+            frmMessage.Hide(False)
 
         End Try
 

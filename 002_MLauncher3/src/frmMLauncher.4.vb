@@ -120,16 +120,15 @@ Partial Public Class frmMLauncher
         End If
 
         writer.WriteLine("deleting webdriver....")
-        ' Quit and the kill by process id share one Try, so if Quit throws, killprocessbyId is
-        ' skipped and the exception is swallowed.
+        ' An exception from Quit is swallowed; the driver's process is killed by id either way.
         Try
             If Not (driverInstance Is Nothing) Then
                 driverInstance.Quit()
             End If
-            killprocessbyId(WebServiceProcessId)
         Catch ex As Exception
 
         End Try
+        killprocessbyId(WebServiceProcessId)
         writer.WriteLine("killing myself....")
         killMySelf()
 
@@ -292,9 +291,9 @@ Partial Public Class frmMLauncher
 
     End Sub
     ''' <summary>
-    ''' Appends " --incognito" to the URL. Without a browser path, the combined string goes to the
-    ''' shell and bAutologincoupone is cleared. Otherwise it becomes the browser's argument string
-    ''' and bLaunchPopup is set.
+    ''' Without a browser path, the URL alone goes to the shell and bAutologincoupone is cleared.
+    ''' Otherwise the URL with " --incognito" becomes the browser's argument string and
+    ''' bLaunchPopup is set.
     ''' </summary>
     Private Sub launchsecret(url As String)
         Dim process As System.Diagnostics.Process
@@ -303,7 +302,7 @@ Partial Public Class frmMLauncher
 
         browserPath = getBrowserPath()
         If browserPath = "" Then
-            Process.Start(url + " --incognito")
+            Process.Start(url)
             bAutologincoupone = False
             Exit Sub
         End If
@@ -436,9 +435,7 @@ Partial Public Class frmMLauncher
         Try
             If ServerStart(nPort) = False Then
                 If AddAddress(prefixes.Substring(0, 22)) = True Then
-                    ' The retry's result is not checked; the function returns True unless an
-                    ' exception occurred.
-                    ServerStart(nPort)
+                    Return ServerStart(nPort)
                 End If
             Else
                 Return True
@@ -481,14 +478,19 @@ Partial Public Class frmMLauncher
 
     ''' <summary>
     ''' Slots 0 to 8 are matched on the exact sitetitle, without the extra character the close
-    ''' handler appends. There is no cap, so a window that never closes keeps this loop running.
+    ''' handler appends. A slot without a title is skipped, and a window still there after 50
+    ''' kills, about five seconds, is left.
     ''' </summary>
     Public Sub killPayService()
         Dim index As Integer
+        Dim tries As Integer
         For index = 1 To 9
-            Do While True
+            tries = 0
+            Do While ottServices(index - 1).sitetitle <> "" And tries < 50
                 If FindWindowByCaption(IntPtr.Zero, ottServices(index - 1).sitetitle) <> IntPtr.Zero Then
                     KillProcessbyName(ottServices(index - 1).sitetitle)
+                    tries += 1
+                    Thread.Sleep(100)
                 Else
                     Exit Do
                 End If

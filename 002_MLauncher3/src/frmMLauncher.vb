@@ -65,9 +65,11 @@ Partial Public Class frmMLauncher
         Try
             oProc.Start()
             mver = oProc.StandardOutput.ReadToEnd
+            oProc.WaitForExit()
         Catch ex As Exception
             mver = ""
         End Try
+        oProc.Dispose()
         Console.WriteLine(pdirectory)
 
         Console.WriteLine("checked version string is {0}", mver)
@@ -151,6 +153,8 @@ Partial Public Class frmMLauncher
             End If
         End While
         Try
+            ' The service replaced, if any, is released first.
+            If WebDriverService IsNot Nothing Then WebDriverService.Dispose()
             WebDriverService = ChromeDriverService.CreateDefaultService(Environment.CurrentDirectory, "chromedriver.exe")
             WebDriverService.HideCommandPromptWindow = True
             WebDriverService.SuppressInitialDiagnosticInformation = True
@@ -263,12 +267,11 @@ Partial Public Class frmMLauncher
             options1.AddExcludedArguments("--enable-automation")
             options1.AddExcludedArguments("--disable-component-update")
             Try
-                ' A failure here is swallowed. driverInstance keeps its previous value and the
-                ' outer Catch does not run.
+                ' A failure here goes on to the outer Catch, which ends the launch.
                 driverInstance = New ChromeDriver(WebDriverService, options1)
 
             Catch ex As Exception
-
+                Throw
             End Try
 
             If (Environment.Version.Major < 4) Then
@@ -282,6 +285,7 @@ Partial Public Class frmMLauncher
             mLbuttonPressed = False
             ' Dropping the service makes the next LaunchWebDriverService call create a new one.
             WebDriverService = Nothing
+            Return
         End Try
         If wavveon Then
             Me.driverInstance.Url = options

@@ -317,7 +317,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub picRemote_Click(sender As Object, e As EventArgs) Handles btnRemoteSupport.Click, Button1.Click, MyBase.Click
+    Private Sub picRemote_Click(sender As Object, e As EventArgs) Handles btnRemoteSupport.Click, Button1.Click
         Dim sURL As String = PellaTra_Library.strRemoteSupportUrl
         Dim sPath As String = PellaTra_Library.strRemoteSupportPath
         Dim sPname As String = PellaTra_Library.strRemoteSupportPname

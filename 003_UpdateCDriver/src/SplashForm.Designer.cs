@@ -132,7 +132,7 @@ namespace UpdateCDriver
 			{
 				var aString = FileVersionInfo.GetVersionInfo(strPcottapppath).FileVersion;
 				var bString = strLocalverson;
-				if (Operators.CompareString(aString, bString, false) < 0)
+				if (bString != "" && new Version(aString) < new Version(bString))
 				{
 					return true;
 				}
@@ -185,6 +185,10 @@ namespace UpdateCDriver
 			}
 
 			this.bExecutableinLocal = CopyExecutable(this.strPcottdirpath, shouldOverwrite);
+			if (!System.IO.File.Exists(strPcottapppath) && !System.IO.File.Exists(strinstalledapppath))
+			{
+				return;
+			}
 			if (!this.bExecutableinLocal)
 			{
 				FileVersionInfo.GetVersionInfo(strinstalledapppath);
@@ -201,7 +205,7 @@ namespace UpdateCDriver
 			{
 				chromeVer = (global::UpdateCDriver.My.MyProject.Computer.Registry.GetValue("HKEY_CURRENT_USER\\SOFTWARE\\Google\\Chrome\\BLBeacon", "version", "00") ?? "").ToString();
 				chromedriver += "\\chromedriver.exe";
-				chromeVer = chromeVer.Substring(0, 2);
+				chromeVer = chromeVer.Split('.')[0];
 			}
 			catch (Exception ex)
 			{
@@ -235,7 +239,7 @@ namespace UpdateCDriver
 
 			try
 			{
-				strResult = strResult.Substring(13, 2);
+				strResult = strResult.Substring(13).Split('.')[0];
 			}
 			catch (Exception ex)
 			{
@@ -247,7 +251,7 @@ namespace UpdateCDriver
 			if (Operators.CompareString(chromeVer, strResult, false) != 0)
 			{
 				strSitePath = strSitePath + chromeVer + "/chromedriver.zip";
-				this.DownAndReplace(strSitePath, this.strPcottdirpath);
+				this.DownAndReplace(strSitePath, this.bExecutableinLocal ? this.strPcottdirpath : this.strinstalleddirpath);
 			}
 
 			Console.WriteLine(chromeVer);
@@ -256,6 +260,7 @@ namespace UpdateCDriver
 			{
 				p.WaitForExit();
 			}
+			p.Dispose();
 		}
 
 		private bool DownAndReplace(string downloadUrl, string targetdir)
@@ -271,19 +276,23 @@ namespace UpdateCDriver
 				}
 
 				Ionic.Zip.ZipFile zip = Ionic.Zip.ZipFile.Read(fileName_);
-
-				foreach (Ionic.Zip.ZipEntry e in zip)
+				try
 				{
-					if (!IsInsideFolder(targetdir, e.FileName))
+					foreach (Ionic.Zip.ZipEntry e in zip)
 					{
-						continue;
+						if (!IsInsideFolder(targetdir, e.FileName))
+						{
+							continue;
+						}
+						e.Extract(targetdir, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently);
 					}
-					e.Extract(targetdir, Ionic.Zip.ExtractExistingFileAction.OverwriteSilently);
 				}
+				finally
+				{
+					zip.Dispose();
 
-				zip.Dispose();
-
-				System.IO.File.Delete(fileName_);
+					System.IO.File.Delete(fileName_);
+				}
 			}
 			catch (Exception ex)
 			{

@@ -38,9 +38,11 @@ Public Class CommandServerTests
         Dim open As Integer = 0
         For i = 1 To 2
             Assert.Equal("OK", Ask("cmd=cookiesite&site=Tving&clip=https://ott.example/svc/tving/title/" & i))
+            Assert.Contains("/tving/title/" & i & """", ottServices(FindServicebytag("Tving")).cookies)  ' the ticket's cookies open the title
             Assert.True(SpinWait.SpinUntil(Function() Not {0, open}.Contains(onlyWindowsProcess()), 30000))
             open = onlyWindowsProcess()
         Next
+        Assert.True(findServiceWindowEx("", "").Length > 20)  ' an empty fragment matches every process, more than 20
     End Sub
 
     <Fact>

@@ -125,6 +125,35 @@ Public Class LaunchTests
     Public Sub WavveOnOpens()
         Click("Wavveon")
         Assert.Contains("/svc/wavveon", DriverPage("/svc/"))
+        ' Chrome failing to start (the browser path names another program) ends the launch, of a plain clip too, and
+        ' drops the driver service for the next launch.
+        Const appPaths As String = "HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\chrome.exe"
+        Dim chrome As Object = Microsoft.Win32.Registry.GetValue(appPaths, "", "")
+        Dim idx As Integer = FindServicebytag("Wavveon")
+        Dim guest As Boolean = ottServices(idx).bguest
+        Try
+            Microsoft.Win32.Registry.SetValue(appPaths, "", "/bin/false")
+            ottServices(idx).bguest = False
+            Click("Wavveon")
+            Assert.Null(GetType(frmMLauncher).GetField("WebDriverService", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(launcher.Form))
+        Finally
+            ottServices(idx).bguest = guest
+            Microsoft.Win32.Registry.SetValue(appPaths, "", chrome)
+        End Try
+    End Sub
+
+    ' The password manager's machine policy counts as off only where it is set so; setting it creates the policy key.
+    <Fact>
+    Public Sub PasswordManagerPolicyIsOffOnlyWhereSetSo()
+        Const policy As String = "SOFTWARE\Policies\Google\Chrome"
+        Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(policy, False)
+        Try
+            Assert.False(getBrowserPolicyForPassword())
+            setBrowserPolicyForPassword(True)
+            Assert.True(getBrowserPolicyForPassword())
+        Finally
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(policy, False)
+        End Try
     End Sub
 
     <Fact>

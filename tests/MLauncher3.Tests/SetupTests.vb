@@ -146,7 +146,11 @@ Public Class SetupTests
         Dim exe = Path.Combine(Environment.CurrentDirectory, "remote2.exe")
         Dim log = Path.Combine(Environment.CurrentDirectory, "remotesupport.log")
         Dim before = If(File.Exists(log), File.ReadAllLines(log).Length, 0)
-        launcher.Run(Sub() WithSetup(Sub(s) s.Button1.PerformClick()))
+        launcher.Run(Sub() WithSetup(Sub(s)  ' a click on the dialog itself, off its buttons, leaves it open
+                                         GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(s, {EventArgs.Empty})
+                                         Assert.True(s.Visible)
+                                         s.Button1.PerformClick()
+                                     End Sub))
         Assert.True(File.Exists(exe))
         For i = 1 To 60
             If File.Exists(log) AndAlso File.ReadAllLines(log).Skip(before).Any(Function(l) l.Contains("remote2 session")) Then Exit For

@@ -1,6 +1,7 @@
 ' U1 through UpdateMlauncher's own SplashForm.LaunchMLauncher2, against the stand-in server (started by
 ' scripts/test.sh): a newer launcher on the server is downloaded, unpacked into Pcott (the Chrome extension
-' into its folder) and started; an older one is not downloaded, and the local launcher is started.
+' into its folder) and started; an older one is not downloaded, and the local launcher is started, refreshed from a
+' newer install (versions compared by number: 10 is newer than 9).
 Imports System.Reflection.Emit
 
 Public Class UpdateTests
@@ -58,6 +59,9 @@ Public Class UpdateTests
         Dim launcher = RunUpdate("1.5.0.0", "1.0.0.0")
         launcher.Kill()
         Assert.Equal("1.5.0.0", FileVersionInfo.GetVersionInfo(PcottFile("MLauncher2.exe")).FileVersion)
+        RunUpdate("9.0.0.0", "1.0.0.0").Kill()
+        RunUpdate("10.0.0.0", "9.0.0.0").Kill()
+        Assert.Equal("10.0.0.0", FileVersionInfo.GetVersionInfo(PcottFile("MLauncher2.exe")).FileVersion)
         Assert.Empty(Directory.GetFiles(Path.Combine(root, "user", "AppData", "Local", "Google"), "manifest.json", SearchOption.AllDirectories))
     End Sub
 End Class
