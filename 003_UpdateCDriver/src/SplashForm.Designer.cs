@@ -3,10 +3,8 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Diagnostics;
 using System.Drawing;
-using System.Runtime.CompilerServices;
 using System.Windows.Forms;
 using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using UpdateCDriver.My;
 using UpdateCDriver.My.Resources;
 
@@ -102,10 +100,8 @@ namespace UpdateCDriver
 					}
 				}
 			}
-			catch (Exception ex)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(ex);
-				ProjectData.ClearProjectError();
 				return false;
 			}
 
@@ -130,9 +126,7 @@ namespace UpdateCDriver
 
 			if (System.IO.File.Exists(strPcottapppath))
 			{
-				var aString = FileVersionInfo.GetVersionInfo(strPcottapppath).FileVersion;
-				var bString = strLocalverson;
-				if (bString != "" && new Version(aString) < new Version(bString))
+				if (strLocalverson != "" && new Version(FileVersionInfo.GetVersionInfo(strPcottapppath).FileVersion) < new Version(strLocalverson))
 				{
 					return true;
 				}
@@ -143,7 +137,7 @@ namespace UpdateCDriver
 			}
 			else
 			{
-				if (Operators.CompareString(strLocalverson, "", false) == 0)
+				if (strLocalverson == "")
 				{
 					Interaction.MsgBox("설치된 OTT 프로그램이 손상되었습니다. 재 설치 하시기 바랍니다.", MsgBoxStyle.Critical, "무비넷 OTT");
 					Close();
@@ -207,11 +201,9 @@ namespace UpdateCDriver
 				chromedriver += "\\chromedriver.exe";
 				chromeVer = chromeVer.Split('.')[0];
 			}
-			catch (Exception ex)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(ex);
 				chromeVer = "00";
-				ProjectData.ClearProjectError();
 			}
 			Process p = new Process();
 
@@ -231,24 +223,20 @@ namespace UpdateCDriver
 				bStarted = p.Start();
 				strResult = p.StandardOutput.ReadToEnd();
 			}
-			catch (Exception ex)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(ex);
-				ProjectData.ClearProjectError();
 			}
 
 			try
 			{
 				strResult = strResult.Substring(13).Split('.')[0];
 			}
-			catch (Exception ex)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(ex);
 				strResult = "00";
-				ProjectData.ClearProjectError();
 			}
 
-			if (Operators.CompareString(chromeVer, strResult, false) != 0)
+			if (chromeVer != strResult)
 			{
 				strSitePath = strSitePath + chromeVer + "/chromedriver.zip";
 				this.DownAndReplace(strSitePath, this.bExecutableinLocal ? this.strPcottdirpath : this.strinstalleddirpath);
@@ -267,15 +255,15 @@ namespace UpdateCDriver
 		{
 			try
 			{
-				string fileName_ = Conversions.ToString(DateTime.Now.Ticks) + ".tmp";
+				string strTempFileName = DateTime.Now.Ticks.ToString() + ".tmp";
 				using (System.Net.WebClient webClient = new System.Net.WebClient())
 				{
 					webClient.Credentials = new System.Net.NetworkCredential("...", "...");
-					fileName_ = System.IO.Path.Combine(targetdir, fileName_);
-					webClient.DownloadFile(downloadUrl, fileName_);
+					strTempFileName = System.IO.Path.Combine(targetdir, strTempFileName);
+					webClient.DownloadFile(downloadUrl, strTempFileName);
 				}
 
-				Ionic.Zip.ZipFile zip = Ionic.Zip.ZipFile.Read(fileName_);
+				Ionic.Zip.ZipFile zip = Ionic.Zip.ZipFile.Read(strTempFileName);
 				try
 				{
 					foreach (Ionic.Zip.ZipEntry e in zip)
@@ -291,13 +279,11 @@ namespace UpdateCDriver
 				{
 					zip.Dispose();
 
-					System.IO.File.Delete(fileName_);
+					System.IO.File.Delete(strTempFileName);
 				}
 			}
-			catch (Exception ex)
+			catch (Exception)
 			{
-				ProjectData.SetProjectError(ex);
-				ProjectData.ClearProjectError();
 				return false;
 			}
 
@@ -357,20 +343,6 @@ namespace UpdateCDriver
 			this.ResumeLayout(false);
 		}
 
-		private BackgroundWorker _BackgroundWorker1;
-
-		internal virtual BackgroundWorker BackgroundWorker1
-		{
-			get
-			{
-				return this._BackgroundWorker1;
-			}
-
-			[MethodImpl(MethodImplOptions.Synchronized)]
-			set
-			{
-				this._BackgroundWorker1 = value;
-			}
-		}
+		internal BackgroundWorker BackgroundWorker1;
 	}
 }
