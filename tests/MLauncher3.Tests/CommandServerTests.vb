@@ -1,4 +1,4 @@
-' M11, M14 to M18: the local command server, the free event, the news ticker, button pages, the code helper,
+' The local command server, the free event, the news ticker, button pages, the code helper,
 ' the motel label and closing, through frmMLauncher's own members and its server on http://localhost:8011/.
 <Collection("launcher")>
 Public Class CommandServerTests
@@ -14,7 +14,7 @@ Public Class CommandServerTests
         End Using
     End Function
 
-    ' M17: the extension's reports reach their members (a playing service's timer, which LaunchTests sees started,
+    ' The extension's reports reach their members (a playing service's timer, which LaunchTests sees started,
     ' is stopped when its window closes); a ticket request answers the service's cookies.
     <Fact>
     Public Sub RequestsReachTheMembersThatTakeThem()
@@ -25,7 +25,7 @@ Public Class CommandServerTests
         Assert.Contains("pcott_session", Ask("cmd=ticket&site=Netflix"))
     End Sub
 
-    ' M17: a title played (cookiesite) while the service's window is open takes that window's place: one is left.
+    ' A title played (cookiesite) while the service's window is open takes that window's place: one is left.
     <Fact>
     Public Sub PlayingAnotherTitleLeavesOneWindow()
         Dim title = ottServices(FindServicebytag("Tving")).sitekname
@@ -51,7 +51,7 @@ Public Class CommandServerTests
         Assert.Equal(Net.HttpStatusCode.NotFound, CType(ex.Response, Net.HttpWebResponse).StatusCode)
     End Sub
 
-    ' M14: the event page opens while the room has coupons; the page's call back (loosegame) records the play
+    ' The event page opens while the room has coupons; the page's call back (loosegame) records the play
     ' and returns to the slider; the room must then wait, and once the month's coupons are won it is refused.
     <Fact>
     Public Sub FreeEventChecksTheRoomsCoupons()
@@ -72,7 +72,7 @@ Public Class CommandServerTests
         Assert.Contains(seen, Function(s) s.Contains("이번달 쿠폰이 모두 소진되었습니다"))
     End Sub
 
-    ' M16: the news ticker scrolls; the page picture turns the button page and back.
+    ' The news ticker scrolls; the page picture turns the button page and back.
     <Fact>
     Public Sub NewsTickerScrolls()
         Dim f = launcher.Form
@@ -115,7 +115,7 @@ Public Class CommandServerTests
         Return If(state("tvlogins")?.ToList(), New List(Of Newtonsoft.Json.Linq.JToken))
     End Function
 
-    ' M16, the Netflix code helper: 취소 signs nothing in; the code typed and 확인 sign the room's TV in with the room's
+    ' The Netflix code helper: 취소 signs nothing in; the code typed and 확인 sign the room's TV in with the room's
     ' Netflix ticket; on the admin PC, the TV of the room number typed.
     <Fact>
     Public Sub CodeHelperSignsTheRoomsTvIn()
@@ -141,7 +141,7 @@ Public Class CommandServerTests
         End Try
     End Sub
 
-    ' M11: the OTT label hides the launcher and shows it again.
+    ' The OTT label hides the launcher and shows it again.
     <Fact>
     Public Sub OttLabelHidesAndShowsTheLauncher()
         Dim f = launcher.Form
@@ -152,7 +152,7 @@ Public Class CommandServerTests
         Assert.Equal(hidden, bHideBottom)
     End Sub
 
-    ' M15: a right click on the motel name asks before closing; answering no leaves the launcher open.
+    ' A right click on the motel name asks before closing; answering no leaves the launcher open.
     <Fact>
     Public Sub MotelNameRightClickAsksBeforeClosing()
         Dim f = launcher.Form
@@ -162,7 +162,7 @@ Public Class CommandServerTests
         Assert.True(launcher.Run(Function() f.Visible))
     End Sub
 
-    ' M18: a second launcher, started and closed on its own UI thread, cleans up to "closed done!" and ends its
+    ' A second launcher, started and closed on its own UI thread, cleans up to "closed done!" and ends its
     ' message loop. Its close stops the (shared) command server flag and resets the boot time, which are put back.
     <Fact>
     Public Sub ClosingCleansUpToClosedDone()

@@ -1,4 +1,4 @@
-' M2 to M10: each of the launcher's own buttons, as InitialProcedure lays it out and clicked through mlButton_Click,
+' Each of the launcher's own buttons, as InitialProcedure lays it out and clicked through mlButton_Click,
 ' opens its chrome window on the right address (through ChromeDriver, or as an --app window); an open window is
 ' brought forward instead of opened again; and the refusals: no ticket, a wrong adult code, not ready yet.
 <Collection("launcher")>

@@ -1,4 +1,4 @@
-' M12 the settings dialog (frmPellaTra_Setup) and M13 the sound controls, on the launcher's UI thread.
+' The settings dialog (frmPellaTra_Setup) and the sound controls, on the launcher's UI thread.
 ' Every test leaves the room as the fixture registered it (motel 1001, room 301).
 <Collection("launcher")>
 Public Class SetupTests

@@ -1,4 +1,4 @@
-// C1 through UpdateCDriver's own SplashForm.CheckChromium, against the stand-in server (started by scripts/test.sh,
+// The driver update, through UpdateCDriver's own SplashForm.CheckChromium, against the stand-in server (started by scripts/test.sh,
 // which also puts Chrome's version in Mono's registry): a driver of another version (here: none yet) is fetched
 // and unpacked into Pcott; one of Chrome's version is left alone, one whose major version only begins like Chrome's
 // is not; a newer install (10 against 9) is copied over Pcott's launcher.

@@ -1,4 +1,4 @@
-' U1 through UpdateMlauncher's own SplashForm.LaunchMLauncher2, against the stand-in server (started by
+' The update and start, through UpdateMlauncher's own SplashForm.LaunchMLauncher2, against the stand-in server (started by
 ' scripts/test.sh): a newer launcher on the server is downloaded, unpacked into Pcott (the Chrome extension
 ' into its folder) and started; an older one is not downloaded, and the local launcher is started, refreshed from a
 ' newer install (versions compared by number: 10 is newer than 9).
