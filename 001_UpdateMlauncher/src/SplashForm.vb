@@ -194,9 +194,7 @@ Partial Public Class SplashForm
                 Dim postData As String = "mac_address=" + strMac_address
                 If version <> "" Then
                     postData = postData + "&version=" + version
-                    Dim framework As String
-                    framework = "4.6"
-                    postData = postData + "&framework=" + framework
+                    postData = postData + "&framework=4.6"
 
                 End If
 
@@ -212,7 +210,7 @@ Partial Public Class SplashForm
             Dim Response As WebResponse
             Try
                 Response = Request.GetResponse
-                If Response.ResponseUri.AbsoluteUri.ToString = HostAddress Then
+                If Response.ResponseUri.AbsoluteUri = HostAddress Then
                     CheckURL = True
                     If version <> "" Then
                         Dim query_from_header = New Dictionary(Of String, String)
@@ -499,7 +497,6 @@ Partial Public Class SplashForm
 
         LaunchMLauncher2()
 
-        Dim processList As Process() = System.Diagnostics.Process.GetProcessesByName("Mlauncher2")
         Dim k As Integer = 0
         While k <= 0 AndAlso PellatraProcess IsNot Nothing AndAlso Not PellatraProcess.HasExited
             System.Threading.Thread.Sleep(100)
