@@ -19,7 +19,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnRegister.Click
+    Private Sub btnRegister_Click(sender As Object, e As EventArgs) Handles btnRegister.Click
         Dim bRegistered As Boolean
 
         bRegistered = PellaTra_Library.MotelRegister(txtMotel_Code.Text, txtRoom_Number.Text, TxtMotel_Key.Text)
@@ -40,7 +40,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub PellaTra_Launcher2_form_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmPellaTra_Setup_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim lpCount As Integer
         Dim i As Integer
         Dim NameBuffer As New StringBuilder(200)
@@ -68,8 +68,8 @@ Public Class frmPellaTra_Setup
 
         For i = 1 To lpCount
             If PellaTra_Library.GetAudioDeviceNameEx(i - 1, NameBuffer) > 0 Then
-                AudioDeviceForTV.Items.Add(CType(NameBuffer.ToString, String))
-                AudioDeviceForPC.Items.Add(CType(NameBuffer.ToString, String))
+                AudioDeviceForTV.Items.Add(NameBuffer.ToString)
+                AudioDeviceForPC.Items.Add(NameBuffer.ToString)
             End If
         Next
 
@@ -151,7 +151,7 @@ Public Class frmPellaTra_Setup
     Private Sub frmSetupOKbutton_Click(sender As Object, e As EventArgs) Handles frmSetupOKbutton.Click
         If bAdminCheck And PellaTra_Library.biscounter Then
             bAdminCheck = False
-            PellaTra_Library.bServiceChange = CBool(PellaTra_Library.checkreset())
+            PellaTra_Library.bServiceChange = PellaTra_Library.checkreset()
         End If
 
         If AudioDeviceForPC.SelectedIndex <> -1 Then
@@ -199,7 +199,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles btnRemove.Click
+    Private Sub btnRemove_Click(sender As Object, e As EventArgs) Handles btnRemove.Click
         Dim TempPass As String
 
         If PellaTra_Library.strHandPhone.Length < 4 Then
@@ -244,7 +244,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles btnRemoteSave.Click
+    Private Sub btnRemoteSave_Click(sender As Object, e As EventArgs) Handles btnRemoteSave.Click
         Dim TempPass As String
 
         If PellaTra_Library.strHandPhone.Length < 4 Then
@@ -317,7 +317,7 @@ Public Class frmPellaTra_Setup
 
     End Sub
 
-    Private Sub picRemote_Click(sender As Object, e As EventArgs) Handles btnRemoteSupport.Click, Button1.Click
+    Private Sub btnRemoteSupport_Click(sender As Object, e As EventArgs) Handles btnRemoteSupport.Click, Button1.Click
         Dim sURL As String = PellaTra_Library.strRemoteSupportUrl
         Dim sPath As String = PellaTra_Library.strRemoteSupportPath
         Dim sPname As String = PellaTra_Library.strRemoteSupportPname
