@@ -245,9 +245,7 @@ Public Class FrmNFhelper
 
     Private Sub PictureBox2_Click(sender As Object, e As EventArgs) Handles PictureBox2.Click
         ' Asks for confirmation first; restart is called only when the user answers OK.
-        Dim re1 = MsgBox("재 실행 하시겠습니까?", MsgBoxStyle.OkCancel, "무비넷 x eldelor")
-
-        If re1 = vbOK Then
+        If MsgBox("재 실행 하시겠습니까?", MsgBoxStyle.OkCancel, "무비넷 x eldelor") = vbOK Then
             restart()
         End If
 

@@ -45,7 +45,7 @@ Partial Public Module PellaTra_Library
         Dim req As HttpWebRequest
 
         req = HttpWebRequest.Create(apicall)
-        Dim adsResult As String = ""
+        Dim strPasscode As String = ""
         req.Method = "POST"
 
         Dim sendData As Byte() = New Byte(content.Length) {}
@@ -71,16 +71,14 @@ Partial Public Module PellaTra_Library
             Dim sr As StreamReader = New StreamReader(respStream, System.Text.Encoding.UTF8)
             ' The whole response body is returned as-is, with no parsing, so the caller must
             ' interpret the passcode format itself.
-            Dim strResp As String = sr.ReadToEnd()
+            strPasscode = sr.ReadToEnd()
             sr.Close()
-
-            adsResult = strResp
 
         Catch ex As Exception
             Console.WriteLine("getPasscode Exception!")
             ' Any network or HTTP failure gives an empty string, so callers cannot tell a failed
             ' request from an empty server reply.
-            adsResult = ""
+            strPasscode = ""
         Finally
             ' The response is closed here whether reading succeeded or not; resp stays Nothing if
             ' GetResponse itself threw.
@@ -88,7 +86,7 @@ Partial Public Module PellaTra_Library
                 resp.Close()
             End If
         End Try
-        Return adsResult
+        Return strPasscode
     End Function
 
     ''' <summary>
@@ -460,15 +458,12 @@ Partial Public Module PellaTra_Library
     ''' </summary>
     Function GetImageFromURL(ByVal url As String) As System.Drawing.Image
 
-        Dim result As System.Drawing.Image = Nothing
-
         Try
 
             Dim webClient As WebClient = New WebClient
 
             Dim imageStream As Stream = webClient.OpenRead(url)
-            result = System.Drawing.Image.FromStream(imageStream)
-            Return result
+            Return System.Drawing.Image.FromStream(imageStream)
         Catch ex As Exception
             Console.WriteLine(ex.Message)
             Return Nothing
@@ -836,7 +831,6 @@ Partial Public Module PellaTra_Library
     ''' be cleaned up are launched.
     ''' </summary>
     Public Sub KilltProcessExceptSnapshot(ByVal pname As String, ByRef snapshot As Generic.List(Of Integer))
-        Dim pidlist As New Generic.List(Of Integer)
         Dim processList As System.Diagnostics.Process() = System.Diagnostics.Process.GetProcesses()
         Try
             For ppi As Integer = 0 To processList.Length - 1

@@ -83,7 +83,7 @@ Partial Public Module PellaTra_Library
             Dim Request As HttpWebRequest = WebRequest.Create(New Uri(HostAddress))
             Request.UserAgent = constUseragent
             Using Response As WebResponse = Request.GetResponse
-                Return Response.ResponseUri.AbsoluteUri.ToString = HostAddress
+                Return Response.ResponseUri.AbsoluteUri = HostAddress
             End Using
         Catch ex As Exception
             Return False

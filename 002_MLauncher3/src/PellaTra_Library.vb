@@ -82,7 +82,6 @@ Partial Public Module PellaTra_Library
 
                 bisSuperUser = IIf(dhead("superuser") = "Y", True, False)
                 bisAdmin = IIf(dhead("admin") = "Y", True, False)
-                Dim z = bisAdmin
 
                 bRegister = IIf(dhead("Register") = "OK", True, False)
 
@@ -456,8 +455,7 @@ Partial Public Module PellaTra_Library
         Dim n As Integer = 0
         For Each wProcess As Process In p
             Console.WriteLine(wProcess.ProcessName)
-            Dim s As String = _BROWSER_PROCESS_NAME
-            If wProcess.ProcessName = s Then
+            If wProcess.ProcessName = _BROWSER_PROCESS_NAME Then
                 n += 1
             End If
         Next
