@@ -62,7 +62,6 @@ Partial Public Class frmMLauncher
     ''' the local server and its threads. Each stage writes a checkpoint line to terminate.txt.
     ''' </summary>
     Private Sub frmMLauncher_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
-        Dim processlists As Process = Process.GetCurrentProcess()
         Dim index As Integer
         ' Opened in append mode, so every close adds its checkpoints to the same file in the
         ' current directory.
@@ -245,7 +244,6 @@ Partial Public Class frmMLauncher
     End Sub
     Private Sub btnCTV_Click(sender As Object, e As EventArgs)
         Dim windowPtr As IntPtr
-        Dim process As System.Diagnostics.Process
         Dim ctvPass As DialogResult
         windowPtr = FindWindowByCaption(IntPtr.Zero, strCtvTitle)
         If windowPtr = IntPtr.Zero Then
@@ -296,7 +294,6 @@ Partial Public Class frmMLauncher
     ''' bLaunchPopup is set.
     ''' </summary>
     Private Sub launchsecret(url As String)
-        Dim process As System.Diagnostics.Process
         Dim browserPath As String
         Dim processinfo As ProcessStartInfo
 
@@ -308,7 +305,7 @@ Partial Public Class frmMLauncher
         End If
         processinfo = New ProcessStartInfo(browserPath, url + " --incognito")
         bLaunchPopup = True
-        process = System.Diagnostics.Process.Start(processinfo)
+        System.Diagnostics.Process.Start(processinfo)
 
     End Sub
 
@@ -316,7 +313,7 @@ Partial Public Class frmMLauncher
     ''' One handler for all seven service timers. The timer's Tag names the service, and
     ''' FindServicebytag maps that name to its ottServices slot.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles TvingTimer.Tick, DisneyplusTimer.Tick, WavveTimer.Tick, WatchaTimer.Tick, NetflixTimer.Tick, AppletvplusTimer.Tick, CoupangplayTimer.Tick
+    Private Sub serviceTimer_Tick(sender As Object, e As EventArgs) Handles TvingTimer.Tick, DisneyplusTimer.Tick, WavveTimer.Tick, WatchaTimer.Tick, NetflixTimer.Tick, AppletvplusTimer.Tick, CoupangplayTimer.Tick
         Dim sname As String
         Dim findex As Integer
 
@@ -348,7 +345,7 @@ Partial Public Class frmMLauncher
     ''' whole call, including the 3-second pause at the end.
     ''' </summary>
     Private Sub mlButton_Click(sender As Object, e As EventArgs) Handles btnPremium.Click, Button1.Click, Button2.Click, Button3.Click, btnCTV.Click, btnService1.Click, btnService2.Click, PictureBox1.Click, Button4.Click, Button5.Click, Button6.Click, Button7.Click, Button8.Click, Button9.Click, Button10.Click, Button11.Click, Button12.Click
-        Dim tabindex As Integer
+        Dim serviceIndex As Integer
         sender.enabled = False 'Disable button
         If Not bReadyGetCommand Then
             MsgBox("잠시 후에 이용해 주시기 바랍니다.")
@@ -376,10 +373,10 @@ Partial Public Class frmMLauncher
             Case "Netflix", "Tving", "Disneyplus", "Wavve", "Watcha", "Appletvplus", "Coupangplay"
                 Console.WriteLine(sender.tag)
                 If checkExtension() Then
-                    tabindex = FindServicebytag(sender.tag)
-                    Console.WriteLine("{0}", tabindex)
+                    serviceIndex = FindServicebytag(sender.tag)
+                    Console.WriteLine("{0}", serviceIndex)
                     ' The slot is marked as guest before CookieBtn runs for it.
-                    ottServices(tabindex).bguest = True
+                    ottServices(serviceIndex).bguest = True
                     CookieBtn(sender, e)
                 Else
                     MsgBox("OTT 서비스를 이용하시려면 브라우저 확장프로그램을 모두 기동해야 합니다.", MsgBoxStyle.Critical, title:="PC OTT 서비스")
@@ -513,8 +510,8 @@ Partial Public Class frmMLauncher
         End If
 
         Dim body As IO.Stream = request.InputStream
-        Dim encoding__1 As System.Text.Encoding = request.ContentEncoding
-        Dim reader As IO.StreamReader = New IO.StreamReader(body, encoding__1)
+        Dim encoding As System.Text.Encoding = request.ContentEncoding
+        Dim reader As IO.StreamReader = New IO.StreamReader(body, encoding)
 
         Dim s As String = reader.ReadToEnd()
 

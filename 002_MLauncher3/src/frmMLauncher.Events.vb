@@ -169,7 +169,7 @@ Partial Public Class frmMLauncher
     End Sub
 
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMLauncher_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim domain As AppDomain = AppDomain.CurrentDomain
 
 
@@ -255,7 +255,7 @@ Partial Public Class frmMLauncher
         mainprocess = Process.GetCurrentProcess
         mainprocess.EnableRaisingEvents = True
         AddHandler SystemEvents.SessionEnded, AddressOf MySessionEndedEventHandler
-        AddHandler SystemEvents.DisplaySettingsChanged, AddressOf MyEventHandler1
+        AddHandler SystemEvents.DisplaySettingsChanged, AddressOf SystemEvents_DisplaySettingsChanged
 
         Try
             File.Delete("terminate.txt")
@@ -335,7 +335,7 @@ Partial Public Class frmMLauncher
 
     End Sub
 
-    Private Sub PictureBox3_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles picSpeaker.MouseHover
+    Private Sub picSpeaker_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles picSpeaker.MouseHover
 
     End Sub
 
@@ -450,9 +450,7 @@ Partial Public Class frmMLauncher
     End Sub
 
     Private Sub frmMlauncher_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
-        Dim hWndMain As Long = Me.Handle
-
-        SetWindowBottom(hWndMain)
+        SetWindowBottom(Me.Handle)
 
         Me.Show()
         strMainX = Me.Left
@@ -464,7 +462,6 @@ Partial Public Class frmMLauncher
             e.Cancel = True
         End If
 
-        Dim bAdminAtClose As Boolean = bisAdmin
         frmClose.Show()
 
         Dim sw As StreamWriter
@@ -495,7 +492,7 @@ Partial Public Class frmMLauncher
         strMainY = Me.Top
 
     End Sub
-    Private Sub PictureBox3_MouseHover_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.MouseHover
+    Private Sub PictureBox3_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox3.MouseHover
         ToolTipforSpeaker.Show("소리 크기 조정 ", PictureBox3)
     End Sub
 
@@ -521,11 +518,11 @@ Partial Public Class frmMLauncher
 
         Dim targeturl As String
         Dim pathToApp As String = getBrowserPath()
-        Dim pid As String
+        Dim servicetag As String
         Dim args As String = ""
         Dim idx As Integer
-        pid = sender.tag
-        idx = FindServicebytag(pid)
+        servicetag = sender.tag
+        idx = FindServicebytag(servicetag)
         If idx <> -1 Then
             PellaTra_Library.ottServices(idx).bHelper = False
             PellaTra_Library.ottServices(idx).retrycounter = 0
@@ -540,8 +537,6 @@ Partial Public Class frmMLauncher
         bAutologincoupone = True
         bLaunchPopup = True
 
-        Dim bCheckRemainingTime As Boolean
-        bCheckRemainingTime = bLaunchIncognito3
 
 
         targeturl = PellaTra_Library.ottServices(idx).siteurl
@@ -638,11 +633,11 @@ Partial Public Class frmMLauncher
         myChrome = DirectCast(sender, Process)
 
         If otherchrome.Length >= 1 Then
-            Dim pid As Integer
-            pid = findservicebypid(myChrome.Id)
-            If pid <> -1 Then
+            Dim index As Integer
+            index = findservicebypid(myChrome.Id)
+            If index <> -1 Then
                 Dim ittime As TimeSpan = myChrome.ExitTime() - myChrome.StartTime
-                HandlerWinclose(pid, ittime)
+                HandlerWinclose(index, ittime)
 
             End If
 
@@ -650,11 +645,9 @@ Partial Public Class frmMLauncher
     End Sub
     Private Sub WavveOnBtn()
         Dim targeturl As String
-        Dim wavveonTitle As String
         Dim pathToApp As String = PellaTra_Library.getBrowserPath()
         Dim idx As Integer
-        wavveonTitle = ""
-        tempWavveonTitle = wavveonTitle
+        tempWavveonTitle = ""
         ChangeDefaultAudio(True)
 
         idx = FindServicebytag("Wavveon")
@@ -700,7 +693,7 @@ Partial Public Class frmMLauncher
 
     End Sub
 
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.Click
+    Private Sub RadioButton2_Click(sender As Object, e As EventArgs) Handles RadioButton2.Click
         Dim devicename As StringBuilder = New StringBuilder(200)
         devicename.Append(deviceForPC)
         Try
@@ -739,7 +732,7 @@ Partial Public Class frmMLauncher
 
     End Sub
 
-    Private Sub Messagehomebox_Click_1(sender As Object, e As EventArgs) Handles Messagehomebox.Click
+    Private Sub Messagehomebox_Click(sender As Object, e As EventArgs) Handles Messagehomebox.Click
 
         launchChromeUrl(strMessageHomeUrl, strMessagehometitle)
 

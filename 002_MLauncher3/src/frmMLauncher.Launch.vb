@@ -70,9 +70,7 @@ Partial Public Class frmMLauncher
     ''' <summary>
     ''' Re-docks the form through DockUnderMLauncher, using the bPositionDefault setting.
     ''' </summary>
-    Sub MyEventHandler1(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim screen_width As Integer = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
-        Dim screen_height As Integer = System.Windows.Forms.Screen.PrimaryScreen.WorkingArea.Height
+    Sub SystemEvents_DisplaySettingsChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         DockUnderMLauncher(bPositionDefault)
     End Sub
 
@@ -185,13 +183,11 @@ Partial Public Class frmMLauncher
         End If
 
         If bSuccess = True Then
-            Dim xx As Object = Nothing
-            Dim yy As EventArgs = EventArgs.Empty
             ' Waits a second and pumps messages so the window close and slider navigation finish
             ' before the premium page starts.
             Thread.Sleep(1000)
             System.Windows.Forms.Application.DoEvents()
-            btnPremium_Click(xx, yy)
+            btnPremium_Click(Nothing, EventArgs.Empty)
 
         End If
 
@@ -382,7 +378,7 @@ Partial Public Class frmMLauncher
         exceptTag = ottServices(servicecode).sitekname + "," + ottServices(servicecode).tag
         winid = findServiceWindow(exceptTag, "chrome")
         ' A zero window id means nothing to close.
-        If winid <> New UInteger() Then
+        If winid <> 0 Then
             killprocessbyId(winid)
         End If
 

@@ -27,7 +27,7 @@ Partial Public Class frmMLauncher
 
 
     ''' <summary>
-    ''' Picked out by its Tag in startTimerbyName, like the other service timers declared below.
+    ''' Picked out by its Tag in startTimerbyName, like the other service timers.
     ''' </summary>
     Friend WithEvents AppletvplusTimer As System.Windows.Forms.Timer
 
@@ -203,16 +203,16 @@ Partial Public Class frmMLauncher
         Return WebServiceProcessId
     End Function
     ''' <summary>
-    ''' Builds Chrome options for one service window: app mode on the URL passed in options, a
+    ''' Builds Chrome options for one service window: app mode on the URL passed in url, a
     ''' profile folder, the optional extension and helper flags. It then starts ChromeDriver on the
     ''' service from LaunchWebDriverService.
     ''' </summary>
-    Private Sub LaunchWebDriver(strPath As String, options As String, Optional wavveon As Boolean = False, Optional nfhelper As Boolean = False)
+    Private Sub LaunchWebDriver(strPath As String, url As String, Optional wavveon As Boolean = False, Optional nfhelper As Boolean = False)
 
         Dim extpath As String
         extpath = Environment.GetEnvironmentVariable("USERPROFILE") + "\AppData\Local\Pellatra\Pcott\pcott30.crx"
         Dim userdir As String
-        Dim options1 As ChromeOptions = New ChromeOptions()
+        Dim driverOptions As ChromeOptions = New ChromeOptions()
 
         userdir = "--user-data-dir=" + Environment.GetEnvironmentVariable("USERPROFILE") + "\AppData\Local\Pellatra\Pcott\Chrome\" + WebDriverProfileCount.ToString()
 
@@ -226,49 +226,49 @@ Partial Public Class frmMLauncher
         resetPasswordManagerInProfile(WebDriverProfileCount)
         WebDriverProfileCount += 1
 
-        ' The wavveon mode opens a fixed start page first. It then navigates to the options URL
+        ' The wavveon mode opens a fixed start page first. It then navigates to url
         ' after the driver exists.
         If wavveon Then
-            options1.AddArguments("app=https://www.wavve.com")
+            driverOptions.AddArguments("app=https://www.wavve.com")
         Else
-            options1.AddArguments("app=" + options)
+            driverOptions.AddArguments("app=" + url)
             ' ChromiumVersion must be an integer string. Integer.Parse throws otherwise, and this
             ' line sits outside the Try.
             If Integer.Parse(ChromiumVersion) < 118 Then
-                options1.AddArguments(userdir)
+                driverOptions.AddArguments(userdir)
             End If
         End If
 
 
         ' The extension is added only when runScript accepts the URL and the window is not a
         ' helper window.
-        If runScript(options) And (nfhelper = False) Then
-            options1.AddExtensions(extpath)
+        If runScript(url) And (nfhelper = False) Then
+            driverOptions.AddExtensions(extpath)
         End If
 
         Try
 
-            options1.BinaryLocation = getBrowserPath()
-            options1.AddArguments("--disable-dev-shm-usage")
-            options1.AddArguments("--no-sandbox")
-            options1.AddArguments("--disable-notifications")
-            options1.AddArguments("--disable-infobars")
+            driverOptions.BinaryLocation = getBrowserPath()
+            driverOptions.AddArguments("--disable-dev-shm-usage")
+            driverOptions.AddArguments("--no-sandbox")
+            driverOptions.AddArguments("--disable-notifications")
+            driverOptions.AddArguments("--disable-infobars")
 
 
             ' A helper window is incognito and headless, and is placed far above the visible
             ' screen.
             If nfhelper Then
-                options1.AddArguments("--incognito")
-                options1.AddArguments("--window-position=0,-2170")
-                options1.AddArguments("--headless")
+                driverOptions.AddArguments("--incognito")
+                driverOptions.AddArguments("--window-position=0,-2170")
+                driverOptions.AddArguments("--headless")
             End If
 
             ' Removes these switches from the defaults ChromeDriver adds to the command line.
-            options1.AddExcludedArguments("--enable-automation")
-            options1.AddExcludedArguments("--disable-component-update")
+            driverOptions.AddExcludedArguments("--enable-automation")
+            driverOptions.AddExcludedArguments("--disable-component-update")
             Try
                 ' A failure here goes on to the outer Catch, which ends the launch.
-                driverInstance = New ChromeDriver(WebDriverService, options1)
+                driverInstance = New ChromeDriver(WebDriverService, driverOptions)
 
             Catch ex As Exception
                 Throw
@@ -288,7 +288,7 @@ Partial Public Class frmMLauncher
             Return
         End Try
         If wavveon Then
-            Me.driverInstance.Url = options
+            Me.driverInstance.Url = url
         End If
 
     End Sub
@@ -353,9 +353,10 @@ Partial Public Class frmMLauncher
                     End If
                 ElseIf (reason.IndexOf("비밀번호를 재설정") >= 0) Or reason.IndexOf("reset your password") >= 0 Then
                     errstr = strNetflixError2
-                    ' The first failure finds the default minimum date and resets the count to 0.
-                    ' Failures at 10:00, 10:02, 10:03 and 10:04 count 0, 1, 2, 3 and all retry. A
-                    ' fifth one at 10:05 reaches 4 and locks the account.
+                    ' The time starts when the form is created; a failure more than 5 minutes after
+                    ' the previous one (or after that start) resets the count to 0. Failures at 10:00,
+                    ' 10:02, 10:03 and 10:04 (the first over 5 minutes after start) count 0, 1, 2, 3
+                    ' and all retry. A fifth one at 10:05 reaches 4 and locks the account.
                     If lastFailPasswordOccured > Now.AddMinutes(-5) Then
                         passwordresetcounter += 1
                     Else
@@ -463,13 +464,13 @@ Partial Public Class frmMLauncher
         End Try
 
         ' Compares TimeSpan text with strChkFingerTime as strings. This works position by position
-        ' for the same "hh:mm:ss" format: "00:00:45.1234567" <= "00:01:00", because the fourth
+        ' for the same "hh:mm:ss" format: "00:00:45.1234567" <= "00:01:00", because the fifth
         ' character '0' sorts before '1'.
         If (ottServices(index).state = "U" Or ottServices(index).state = "Y") And elasped.ToString <= strChkFingerTime Then
             Console.WriteLine("----------------------->window close by fingering!!! {0} ", elasped)
             ottServices(index).lockcount += 1
             ' The account is locked once quick closes reach intLockBound, with the lock feature on
-            ' and a non-admin user. lockcount is reset to 0 only in ShowWaitMessage.
+            ' and a non-admin user. lockcount is reset to 0 in ShowWaitMessage and when SetOttservice fills the slot again.
             If (ottServices(index).lockcount >= intLockBound) And bLockFeature And (bisAdmin = False) Then
                 Console.WriteLine("user block 30 minutes!!!!!!!!!!!!!! " + ottServices(index).tag)
                 lockUser(index, "F")
@@ -535,7 +536,7 @@ Partial Public Class frmMLauncher
         End If
 
         Me.Left = screenwidth - Me.Width
-        Me.FormBorderStyle = BorderStyle.None
+        Me.FormBorderStyle = FormBorderStyle.None
         Me.TopMost = False  ' foreground removed
         Try
             ' A failure to push the window to the bottom of the z-order is only logged.

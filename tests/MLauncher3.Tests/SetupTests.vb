@@ -180,7 +180,7 @@ Public Class SetupTests
         Try
             deviceForTV = name(0) : deviceForPC = name(1)
             launcher.Run(Sub() f.RadioButton2.Checked = True)
-            launcher.CallMember("RadioButton2_CheckedChanged", f.RadioButton2, EventArgs.Empty)
+            launcher.CallMember("RadioButton2_Click", f.RadioButton2, EventArgs.Empty)
             Assert.Equal(deviceForPC, current())
             launcher.Run(Sub() f.RadioButton1.Checked = True)
             launcher.CallMember("RadioButton1_Click", f.RadioButton1, EventArgs.Empty)

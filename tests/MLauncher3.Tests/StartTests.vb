@@ -1,4 +1,4 @@
-' The launcher starts through its own Form2_Load: configuration read, laid out from it, docked, ready; the
+' The launcher starts through its own frmMLauncher_Load: configuration read, laid out from it, docked, ready; the
 ' counter.ini noted, Chrome and its driver checked.
 <Collection("launcher")>
 Public Class StartTests
