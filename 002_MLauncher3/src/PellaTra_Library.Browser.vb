@@ -56,7 +56,7 @@ Partial Public Module PellaTra_Library
     ''' <summary>
     ''' Ends the process that owns the top-level window with exactly this caption.
     ''' </summary>
-    Public Sub KillProcessbyName(caption As String)
+    Public Sub KillProcessbyCaption(caption As String)
         Dim pid As Integer
         GetWindowThreadProcessId(FindWindowByCaption(IntPtr.Zero, caption), pid)
         Try

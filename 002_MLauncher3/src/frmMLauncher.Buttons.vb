@@ -71,16 +71,16 @@ Partial Public Class frmMLauncher
         writer.WriteLine("start browser closing")
         ' Each kill is attempted only when a top-level window with exactly that caption exists.
         If FindWindowByCaption(IntPtr.Zero, strFreeTitle) <> IntPtr.Zero Then
-            KillProcessbyName(strFreeTitle)
+            KillProcessbyCaption(strFreeTitle)
         End If
         If FindWindowByCaption(IntPtr.Zero, strPremiumTitle) <> IntPtr.Zero Then
-            KillProcessbyName(strPremiumTitle)
+            KillProcessbyCaption(strPremiumTitle)
         End If
         If FindWindowByCaption(IntPtr.Zero, strCtvTitle) <> IntPtr.Zero Then
-            KillProcessbyName(strCtvTitle)
+            KillProcessbyCaption(strCtvTitle)
         End If
         If FindWindowByCaption(IntPtr.Zero, strWavveonTitle) <> IntPtr.Zero Then
-            KillProcessbyName(strWavveonTitle)
+            KillProcessbyCaption(strWavveonTitle)
         End If
         writer.WriteLine("start ott browser closing")
         ' index runs 1 to 9 and is used as index - 1, so slots 0 through 8 are covered.
@@ -97,7 +97,7 @@ Partial Public Class frmMLauncher
                 ' kills: iCount reaches 11 after the eleventh kill, and 11 > 10 ends the loop.
                 Do
                     If FindWindowByCaption(IntPtr.Zero, ottServices(index - 1).sitetitle & Convert.ToChar(10240).ToString) <> IntPtr.Zero Then
-                        KillProcessbyName(ottServices(index - 1).sitetitle & Convert.ToChar(10240).ToString)
+                        KillProcessbyCaption(ottServices(index - 1).sitetitle & Convert.ToChar(10240).ToString)
                         iCount += 1
                     Else
                         Exit Do
@@ -109,13 +109,13 @@ Partial Public Class frmMLauncher
         ' The check uses findwindowontop with the plain title, while the kill appends the extra
         ' character to the caption.
         If findwindowontop("광고없는 YOUTUBE", True) <> 0 Then
-            KillProcessbyName("광고없는 YOUTUBE" & Convert.ToChar(10240).ToString)
+            KillProcessbyCaption("광고없는 YOUTUBE" & Convert.ToChar(10240).ToString)
         End If
         If FindWindowByCaption(IntPtr.Zero, strMessagehometitle) <> IntPtr.Zero Then
-            KillProcessbyName(strMessagehometitle)
+            KillProcessbyCaption(strMessagehometitle)
         End If
         If FindWindowByCaption(IntPtr.Zero, strHomepagetitle) <> IntPtr.Zero Then
-            KillProcessbyName(strHomepagetitle)
+            KillProcessbyCaption(strHomepagetitle)
         End If
 
         writer.WriteLine("deleting webdriver....")
@@ -485,7 +485,7 @@ Partial Public Class frmMLauncher
             tries = 0
             Do While ottServices(index - 1).sitetitle <> "" And tries < 50
                 If FindWindowByCaption(IntPtr.Zero, ottServices(index - 1).sitetitle) <> IntPtr.Zero Then
-                    KillProcessbyName(ottServices(index - 1).sitetitle)
+                    KillProcessbyCaption(ottServices(index - 1).sitetitle)
                     tries += 1
                     Thread.Sleep(100)
                 Else

@@ -107,7 +107,7 @@ Partial Public Class frmMLauncher
     Private Sub MouseHook_MouserightDown(ByVal sender As Object, ByVal e As InputHelper.EventArgs.MouseHookEventArgs)
         If e.Button = Windows.Forms.MouseButtons.Right Then
             If logonProcessIndex <> -1 Then
-                KillProcessbyName(PellaTra_Library.ottServices(logonProcessIndex).sitetitle)
+                KillProcessbyCaption(PellaTra_Library.ottServices(logonProcessIndex).sitetitle)
             End If
 
         End If
@@ -567,7 +567,7 @@ Partial Public Class frmMLauncher
             If findwindowontop(PellaTra_Library.ottServices(idx).sitetitle, True) <> IntPtr.Zero Then
                 mLbuttonPressed = False
                 If PellaTra_Library.ottServices(idx).EmergencyMode Or PellaTra_Library.ottServices(idx).RepairMode Then
-                    KillProcessbyName(PellaTra_Library.ottServices(idx).sitetitle)
+                    KillProcessbyCaption(PellaTra_Library.ottServices(idx).sitetitle)
                 Else
                     mLbuttonPressed = False
                     frmMessage.Hide()

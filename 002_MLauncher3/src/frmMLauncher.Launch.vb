@@ -179,7 +179,7 @@ Partial Public Class frmMLauncher
 
         ' Closes an open premium window so that btnPremium_Click opens a single fresh one.
         If (FindWindowByCaption(IntPtr.Zero, strPremiumTitle) <> IntPtr.Zero) Then
-            KillProcessbyName(strPremiumTitle)
+            KillProcessbyCaption(strPremiumTitle)
         End If
 
         If bSuccess = True Then
@@ -238,7 +238,7 @@ Partial Public Class frmMLauncher
         Else
             ' Closes any window titled strFreeTitle so only one free-movie window stays open.
             If (FindWindowByCaption(IntPtr.Zero, strFreeTitle) <> IntPtr.Zero) Then
-                KillProcessbyName(strFreeTitle)
+                KillProcessbyCaption(strFreeTitle)
             End If
             frmMessage.Show()
             LaunchWebDriverService()
@@ -265,7 +265,7 @@ Partial Public Class frmMLauncher
         Else
             '           If window exist , kill window 
             If (FindWindowByCaption(IntPtr.Zero, strPremiumTitle) <> IntPtr.Zero) Then
-                KillProcessbyName(strPremiumTitle)
+                KillProcessbyCaption(strPremiumTitle)
             End If
 
             Process.Start(New ProcessStartInfo(strBrowser, "--app=" & strUrl))
@@ -305,7 +305,7 @@ Partial Public Class frmMLauncher
         End If
 
         If (FindWindowByCaption(IntPtr.Zero, title) <> IntPtr.Zero) Then
-            KillProcessbyName(title)
+            KillProcessbyCaption(title)
         End If
         If tempWavveonTitle = "" Then
             tempWavveonTitle = tempClip
@@ -476,7 +476,7 @@ Partial Public Class frmMLauncher
 
             If title <> "" Then
                 If (FindWindowByCaption(IntPtr.Zero, title) <> IntPtr.Zero) Then
-                    KillProcessbyName(title)
+                    KillProcessbyCaption(title)
                 End If
             End If
         End If

@@ -172,7 +172,7 @@ Public Class frmPellaTra_Setup
 
         If bAdminWindow = True Then
             If PellaTra_Library.FindWindowByCaption(IntPtr.Zero, PellaTra_Library.strAdminTitle) <> IntPtr.Zero Then
-                PellaTra_Library.KillProcessbyName(PellaTra_Library.strAdminTitle)
+                PellaTra_Library.KillProcessbyCaption(PellaTra_Library.strAdminTitle)
             End If
         End If
 
